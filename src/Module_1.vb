@@ -1,0 +1,7 @@
+Module Module_1
+    Sub main()
+
+        ' Show returns at once; main does not wait for the window to close.
+        ZENVIREL408.Show()
+    End Sub
+End Module
