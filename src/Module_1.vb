@@ -2,6 +2,6 @@ Module Module_1
     Sub main()
 
         ' Show returns at once; main does not wait for the window to close.
-        ZENVIREL408.Show()
+        frmMain.Show()
     End Sub
 End Module
