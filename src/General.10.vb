@@ -294,7 +294,7 @@ Partial Module General
                 On Error GoTo 0
                 ' Only the first row for the project is read. There is no EOF check, so a row must
                 ' exist.
-                rs1.Open(strA, cnn1)
+                rs1.Open(strA, cnn)
 
                 'these cells should be completed automatically
                 ExcelSheet = ExcelBook.Worksheets(8)
@@ -326,7 +326,7 @@ Partial Module General
                 ' cells read below reflect the data just written. rs2 was closed after the NOD
                 ' count and is reused here.
                 strA = "SELECT * FROM [RWY_ProbResults] WHERE [Project ID] = " & gnumprojectID & " AND [RWY_ID] = " & Chr(34) & rsPC.Fields("RWY_ID").Value & Chr(34)
-                rs2.Open(strA, cnn1, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+                rs2.Open(strA, cnn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
                 ' Upsert: a new row is added only when none exists for this project and runway.
                 ' Otherwise the first matching row is updated.
                 If rs2.EOF = True Then

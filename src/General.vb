@@ -11,4 +11,12 @@ Partial Module General
         InitiateVariables()
     End Sub
 
+    Function GetConnectionStringMainDatabase() As String
+        Return "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & gdbmainname
+    End Function
+
+    Function GetConnectionStringProjectDatabase() As String
+        Return "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & gdbproject
+    End Function
+
 End Module

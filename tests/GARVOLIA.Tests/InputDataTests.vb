@@ -1,0 +1,80 @@
+Imports System.Windows.Forms
+
+Public Class InputDataTests
+
+    Private ReadOnly mTime As New Date(2024, 1, 1, 10, 15, 0)
+
+    <Fact>
+    Public Sub InputDataVerificationStopsWithoutProjectCharacteristics()
+        NewScratch()
+        Using answers As New DialogAnswerer(DialogResult.OK)
+            General.InputDataVerification()
+            Assert.Equal({"Data required"}, answers.Captions)
+        End Using
+        Assert.False(gbolVerification)
+    End Sub
+
+    <Fact>
+    Public Sub VerifyInputFindsBoundNeitherArrivalNorDeparture()
+        NewScratch()
+        AddAirport()
+        AddOperation("09", "A", "B738", mTime)
+        AddOperation("27", "X", "B738", mTime)
+        AddWeather(mTime)
+        gbolAllRWYIncProb = True
+        Using answers As New DialogAnswerer(DialogResult.No)
+            General.Verify_Input()
+            Assert.Equal({"Analysis Information"}, answers.Captions)
+        End Using
+        Assert.False(gbolVerifyInput)
+        Assert.Equal(0L, Scalar(gdbmainname, "SELECT count(*) FROM RWY_Characteristics WHERE CTRL_Verify_Inputs"))
+    End Sub
+
+    <Fact>
+    Public Sub VerifyInputPassesValidOperationsAndMarksRunways()
+        NewScratch()
+        AddAirport()
+        AddOperation("09", "A", "B738", mTime)
+        AddOperation("27", "D", "B738", mTime)
+        AddWeather(mTime)
+        gbolAllRWYIncProb = True
+        General.Verify_Input()
+        Assert.True(gbolVerifyInput)
+        Assert.Equal(2L, Scalar(gdbmainname, "SELECT count(*) FROM RWY_Characteristics WHERE CTRL_Verify_Inputs"))
+    End Sub
+
+    <Fact>
+    Public Sub IncProbNew2VOWritesProbabilityOrFlagsMissingData()
+        NewScratch()
+        AddAirport()
+        Dim ok As Integer = AddOperation("09", "A", "B738", mTime)
+        Dim noType As Integer = AddOperation("09", "A", "ZZZZ", mTime)
+        Dim noWeather As Integer = AddOperation("09", "D", "B738", mTime.AddDays(1))
+        AddWeather(mTime)
+        gbolAllRWYIncProb = False
+        gstrRWYCalcIncProb = "09"
+        gbolRerun = False
+        General.IncProbNew2_VO()
+
+        Assert.Equal(1L, Scalar(gdbproject, "SELECT count(*) FROM NOD_Probabilities"))
+        Assert.Equal(1.195E-6, CDbl(Scalar(gdbproject, "SELECT P_LDVO FROM NOD_Probabilities WHERE NOD_ID = ?", ok)), 9)
+        Assert.Equal("0|1", Scalar(gdbproject, "SELECT CTRL_Climate || '|' || CTRL_Aircraft FROM NOD_Final WHERE NOD_ID = ?", noType))
+        Assert.Equal("1|0", Scalar(gdbproject, "SELECT CTRL_Climate || '|' || CTRL_Aircraft FROM NOD_Final WHERE NOD_ID = ?", noWeather))
+        Assert.True(gbolMissingData)
+        Assert.Equal(2, gnumbMissingNOD)
+        Assert.Equal(1L, Scalar(gdbmainname, "SELECT count(*) FROM RWY_Characteristics WHERE CTRL_IncProb"))
+    End Sub
+
+    <Fact>
+    Public Sub DeleteRecordsNODProbRemovesOneRunwaysRowsOnly()
+        NewScratch()
+        Dim onNine As Integer = AddOperation("09", "A", "B738", mTime)
+        Dim onTwentySeven As Integer = AddOperation("27", "A", "B738", mTime)
+        Sql(gdbproject, "INSERT INTO NOD_Probabilities (NOD_ID, P_LDVO) VALUES (?, 0.1), (?, 0.2)", onNine, onTwentySeven)
+        gbolAllRWYIncProb = False
+        gstrRWYCalcIncProb = "09"
+        General.DeleteRecordsNODProb()
+        Assert.Equal(CLng(onTwentySeven), Scalar(gdbproject, "SELECT group_concat(NOD_ID) FROM NOD_Probabilities"))
+    End Sub
+
+End Class
