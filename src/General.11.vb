@@ -364,10 +364,6 @@ Partial Module General
 
                 ExcelTable = DirectCast(ExcelWorkBook.Worksheets(7), Microsoft.Office.Interop.Excel.Worksheet)
 
-                ExcelTable.Range("E11").Value = Projtable2.Fields("Apt_Annual_Volume").Value
-                ' Growth is stored as a percentage, and the sheet takes a fraction: 3 becomes
-                ' 0.03.
-                ExcelTable.Range("E12").Value = Projtable2.Fields("Growth").Value / 100
                 ExcelTable.Range("E13").Value = Projtable2.Fields("TLS").Value
                 ExcelTable.Range("C17").Value = Projtable2.Fields("Analyst").Value
 

@@ -34,14 +34,41 @@ Namespace Global.System.Data.OleDb
         End Sub
     End Class
 
+    Public Class OleDbParameter
+        Public Property ParameterName As String
+        Public Property Value As Object
+    End Class
+
+    ''' <summary>The values of a command's ? placeholders, in order.</summary>
+    Public Class OleDbParameterCollection
+        Inherits List(Of OleDbParameter)
+
+        Public Function AddWithValue(ByVal parameterName As String, ByVal value As Object) As OleDbParameter
+            Dim p As New OleDbParameter With {.ParameterName = parameterName, .Value = value}
+            Add(p)
+            Return p
+        End Function
+    End Class
+
     Public Class OleDbCommand
         Public Property CommandText As String
         Public Property Connection As OleDbConnection
+        Public ReadOnly Property Parameters As New OleDbParameterCollection
 
         Public Sub New(ByVal cmdText As String, ByVal connection As OleDbConnection)
             CommandText = cmdText
             Me.Connection = connection
         End Sub
+
+        Friend Function Values() As List(Of Object)
+            Return Parameters.ConvertAll(Function(p) p.Value)
+        End Function
+
+        Public Function ExecuteNonQuery() As Integer
+            Using cmd = Global.ADODB.Jet.NewCommand(Connection.Db, CommandText, Values())
+                Return cmd.ExecuteNonQuery()
+            End Using
+        End Function
     End Class
 
     ''' <summary>
@@ -74,7 +101,7 @@ Namespace Global.System.Data.OleDb
         Public Function Fill(ByVal dataTable As DataTable) As Integer
             Return Run(Function(db)
                            Dim count As Integer = 0
-                           Using cmd = Global.ADODB.Jet.NewCommand(db, SelectCommand.CommandText, Nothing), reader = cmd.ExecuteReader()
+                           Using cmd = Global.ADODB.Jet.NewCommand(db, SelectCommand.CommandText, SelectCommand.Values()), reader = cmd.ExecuteReader()
                                For i As Integer = 0 To reader.FieldCount - 1
                                    If Not dataTable.Columns.Contains(reader.GetName(i)) Then dataTable.Columns.Add(reader.GetName(i), reader.GetFieldType(i))
                                Next
