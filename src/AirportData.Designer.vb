@@ -485,7 +485,6 @@ Partial Class AirportData
         '
         Me.RWY_CharacteristicsBindingSource.DataMember = "RWY_Characteristics"
         Me.RWY_CharacteristicsBindingSource.DataSource = Me.ZENVIREL408_mainDataSet
-        Me.RWY_CharacteristicsBindingSource.Sort = "RWY_ID"
         '
         'DataGridViewTextBoxColumn2
         '
@@ -767,6 +766,8 @@ Partial Class AirportData
         CType(Me.ZENVIREL408_mainDataSet, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.RWY_CharacteristicsDataGridView, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.RWY_CharacteristicsBindingSource, System.ComponentModel.ISupportInitialize).EndInit()
+        ' Sorted after EndInit: Mono's BindingSource binds its list only then.
+        Me.RWY_CharacteristicsBindingSource.Sort = "RWY_ID"
         Me.ResumeLayout(False)
         Me.PerformLayout()
 

@@ -4,6 +4,11 @@
 ''' </summary>
 Public Class AirportData
 
+    ' Mono does not write bound text to the data source on Validate; this does.
+    Friend Shadows Function Validate() As Boolean
+        Return ValidateBindings(Me)
+    End Function
+
     ''' <summary>
     ''' Validate and EndEdit push pending text into the rows before either adapter writes. Both
     ''' tables are then reloaded.

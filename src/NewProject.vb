@@ -6,6 +6,11 @@ Imports System.IO
 ''' </summary>
 Public Class NewProject
 
+    ' Mono does not write bound text to the data source on Validate; this does.
+    Friend Shadows Function Validate() As Boolean
+        Return ValidateBindings(Me)
+    End Function
+
     Private Sub ProjectsBindingNavigatorSaveItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ProjectsBindingNavigatorSaveItem.Click
         ' Any failure in validating or saving is treated as a duplicate project name. The
         ' suggestion appends "1", so "Runway" becomes "Runway1".

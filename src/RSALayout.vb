@@ -2,6 +2,11 @@ Imports Microsoft.Office.Interop
 
 Public Class RSALayout
 
+    ' Mono does not write bound text to the data source on Validate; this does.
+    Friend Shadows Function Validate() As Boolean
+        Return ValidateBindings(Me)
+    End Function
+
     ''' <summary>
     ''' These hold the most recently opened Excel instance; each button starts a new one.
     ''' </summary>

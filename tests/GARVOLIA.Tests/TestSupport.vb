@@ -1,6 +1,8 @@
 Imports System.Windows.Forms
 Imports Mono.Data.Sqlite
 
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>Scratch databases for each test, and answers to the program's dialogs.</summary>
 Friend Module TestSupport
 

@@ -1,0 +1,72 @@
+Imports System.Windows.Forms
+
+''' <summary>The windows over the main database's typed DataSet, through their own handlers.</summary>
+Public Class ProjectFormsTests
+
+    <Fact>
+    Public Sub NewProjectCreatesRowFolderDatabaseAndLoadsIt()
+        NewScratch()
+        gdbproject = ""
+        Dim name As String = "Proj" & Guid.NewGuid().ToString("N").Substring(0, 8)
+        Dim folder As String = Path.Combine(Application.StartupPath, "My RSA Projects", name)
+        Using form As New NewProject(), answers As New DialogAnswerer(DialogResult.OK)
+            form.Show()
+            form.Project_NameTextBox.Text = name
+            form.Airport_NameTextBox.Text = "Test Field"
+            form.cmdCreateProject.PerformClick()
+            Assert.Single(answers.Captions)
+        End Using
+        Dim id As Object = Scalar(gdbmainname, "SELECT [Project ID] FROM Projects WHERE [Project Name] = ?", name)
+        Assert.Equal(CLng(gnumprojectID), id)
+        Assert.Equal(name, gstrprojectfolder)
+        Assert.Equal("Test Field", gstrairportname)
+        Assert.Equal(Application.StartupPath & "\My RSA Projects\" & name & "\" & name & ".mdb", gdbproject)
+        Assert.True(File.Exists(Path.Combine(folder, name & ".mdb")))
+        Assert.True(Directory.Exists(Path.Combine(folder, "RSA Drawings")))
+        Directory.Delete(folder, True)
+    End Sub
+
+    <Fact>
+    Public Sub AirportDataForNewProjectSavesDefaultGrowthAndTLS()
+        NewScratch(7)
+        gbolNewProject = True
+        Using form As New AirportData()
+            form.Show()
+        End Using
+        Assert.False(gbolNewProject)
+        Assert.Equal("2.5|1E-06", Scalar(gdbmainname, "SELECT Growth || '|' || printf('%.0E', TLS) FROM Project_Characteristics WHERE [Project ID] = 7"))
+    End Sub
+
+    <Fact>
+    Public Sub AirportDataSaveRunwayComputesLdaAndRejectsShortId()
+        NewScratch(3)
+        Sql(gdbmainname, "INSERT INTO Project_Characteristics ([Project ID], Growth, TLS) VALUES (3, 2.5, 0.000001)")
+        Using form As New AirportData(), answers As New DialogAnswerer(DialogResult.OK)
+            form.Show()
+            form.cmdAddRWY.PerformClick()
+            form.RWY_IDTextBox.Text = "9"
+            form.ASDATextBox.Text = "9000"
+            form.DispThrTextBox.Text = "1000"
+            form.cmdSaveRWY.PerformClick()
+            Assert.Equal({"Database requirement"}, answers.Captions)
+            Assert.Equal(0L, Scalar(gdbmainname, "SELECT count(*) FROM RWY_Characteristics"))
+
+            form.RWY_IDTextBox.Text = "09"
+            form.cmdSaveRWY.PerformClick()
+        End Using
+        Assert.Equal("3|09|9000.0|1000.0|8000.0", Scalar(gdbmainname, "SELECT [Project ID] || '|' || RWY_ID || '|' || ASDA || '|' || DispThr || '|' || LDA FROM RWY_Characteristics"))
+    End Sub
+
+    <Fact>
+    Public Sub ModelParametersShowsFrequencyRowsAndVeerOffLocationRows()
+        NewScratch()
+        Using form As New ModelParameters()
+            form.Show()
+            Assert.Equal(5, form.Frequency_Model_ParametersBindingSource.Count)
+            form.TabControl1.SelectedTab = form.TabPage3
+            Application.DoEvents()
+            Assert.Equal(10, form.Location_Probability_Model_ParametersBindingSource.Count)
+        End Using
+    End Sub
+
+End Class
