@@ -117,6 +117,7 @@ Namespace Global.Microsoft.Office.Interop.Excel
         Friend SavedThisRun As Boolean
         Friend Dirty As Boolean
         Private ReadOnly mOwner As Workbooks
+        Private mLastSave As MemoryStream
         Private ReadOnly mSheets As New Dictionary(Of IXLWorksheet, Worksheet)
 
         Friend Sub New(ByVal owner As Workbooks, ByVal book As XLWorkbook)
@@ -157,10 +158,10 @@ Namespace Global.Microsoft.Office.Interop.Excel
                           Optional ByVal AddToMru As Object = Nothing, Optional ByVal TextCodepage As Object = Nothing, Optional ByVal TextVisualLayout As Object = Nothing, _
                           Optional ByVal Local As Object = Nothing)
             Dim path As String = FullPath(CStr(Filename))
-            Using buffer As New MemoryStream()
-                Book.SaveAs(buffer)
-                File.WriteAllBytes(path, buffer.ToArray())
-            End Using
+            ' ClosedXML reads its last saved stream again on the next save, so it stays open.
+            mLastSave = New MemoryStream()
+            Book.SaveAs(mLastSave)
+            File.WriteAllBytes(path, mLastSave.ToArray())
             FullName = path
             SavedThisRun = True
             Dirty = False

@@ -1,0 +1,83 @@
+Imports System.Windows.Forms
+Imports Excel = Microsoft.Office.Interop.Excel
+
+''' <summary>The risk analysis over side drawings, and the missing data workbook.</summary>
+Public Class AnalysisTests
+
+    Private ReadOnly mTime As New Date(2024, 1, 1, 10, 15, 0)
+
+    ''' <summary>A project folder with a veer-off drawing made from the template; a "w" near the runway when asked.</summary>
+    Private Function NewDrawing(ByVal withObstacle As Boolean) As String
+        Dim drawings As String = Path.Combine(Application.StartupPath, "My RSA Projects", gstrprojectfolder, "RSA Drawings")
+        Directory.CreateDirectory(drawings)
+        Dim xl As New Excel.Application
+        Dim wb As Excel.Workbook = xl.Workbooks.Open(Application.StartupPath & "\Template - RSA Side Drawing.xlsx")
+        ' As RSALayout makes it: saved under its name first, written, then handed to the user.
+        wb.SaveAs(Path.Combine(drawings, "Side RSA 09-27.xlsx"))
+        Dim ws As Excel.Worksheet = wb.Worksheets(1)
+        ws.Range("N3").Value = 9000
+        ws.Range("E3").Value = 5
+        ' Column 58 lies 10 ft from the runway edge on the sheet-left side, scanned for runway 09.
+        If withObstacle Then ws.Cells(100, 58).Value = "w"
+        xl.Visible = True
+        Return "Side RSA 09-27.xlsx"
+    End Function
+
+    Private Function RiskOfOneLanding(ByVal withObstacle As Boolean) As Object()
+        NewScratch()
+        AddAirport(NewDrawing(withObstacle))
+        Dim id As Integer = AddOperation("09", "A", "B738", mTime)
+        Sql(gdbproject, "INSERT INTO NOD_Probabilities (NOD_ID, P_LDVO, Wingspan) VALUES (?, 0.000002, 117.5)", id)
+        gbolAllRSATotProb = False
+        gbolAllRWYIncProb = False
+        gstrRSACalcTotProb = "09"
+        gstrRWYCalcIncProb = "09"
+        General.RiskNew2()
+        Directory.Delete(Path.Combine(Application.StartupPath, "My RSA Projects", gstrprojectfolder), True)
+        Return {Scalar(gdbproject, "SELECT RSA_Prob FROM RSA_Probabilities_Risk WHERE RSA = '09' AND NOD_ID = ?", id),
+                Scalar(gdbproject, "SELECT Total_Prob FROM RSA_Probabilities_Risk WHERE RSA = '09' AND NOD_ID = ?", id),
+                Scalar(gdbmainname, "SELECT CTRL_TotProbRisk FROM RWY_Characteristics WHERE RWY_ID = '09'")}
+    End Function
+
+    <Fact>
+    Public Sub RiskNew2ObstacleNearRunwayRaisesRsaProbability()
+        Dim clear As Object() = RiskOfOneLanding(False)
+        Dim obstructed As Object() = RiskOfOneLanding(True)
+        Assert.True(CDbl(obstructed(0)) > CDbl(clear(0)))
+        Assert.Equal(0.000002 * (CDbl(obstructed(0)) + 0.22), CDbl(obstructed(1)), 12)
+        Assert.Equal(True, obstructed(2))
+    End Sub
+
+    <Fact>
+    Public Sub RiskNew2StopsOnRunwayWithoutVeerOffDrawing()
+        NewScratch()
+        AddAirport()
+        gbolAllRSATotProb = False
+        gstrRSACalcTotProb = "09"
+        Using answers As New DialogAnswerer(DialogResult.OK)
+            General.RiskNew2()
+            Assert.Equal({"Data required"}, answers.Captions)
+        End Using
+        Assert.Equal(0L, Scalar(gdbproject, "SELECT count(*) FROM RSA_Probabilities_Risk"))
+    End Sub
+
+    <Fact>
+    Public Sub MissingDataOutputListsMissingAircraftType()
+        NewScratch()
+        Dim folder As String = Path.Combine(Application.StartupPath, "My RSA Projects", gstrprojectfolder)
+        Directory.CreateDirectory(folder)
+        Dim id As Integer = AddOperation("09", "A", "ZZZZ", mTime)
+        Sql(gdbproject, "UPDATE NOD_Final SET CTRL_Aircraft = 1 WHERE NOD_ID = ?", id)
+        Sql(gdbproject, "INSERT INTO NOD_Probabilities (NOD_ID) VALUES (?)", id + 1)
+        General.MissingDataOutput()
+
+        Dim xl As New Excel.Application
+        Dim ws As Excel.Worksheet = xl.Workbooks.Open(Path.Combine(folder, "Missing Data.xlsx")).Worksheets(1)
+        Assert.Equal("Missing Aircraft", ws.Name)
+        Assert.Equal("ZZZZ", ws.Range("A2").Value)
+        Assert.Null(ws.Range("A3").Value)
+        xl.Quit()
+        Directory.Delete(folder, True)
+    End Sub
+
+End Class
