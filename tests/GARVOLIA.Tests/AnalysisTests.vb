@@ -6,26 +6,9 @@ Public Class AnalysisTests
 
     Private ReadOnly mTime As New Date(2024, 1, 1, 10, 15, 0)
 
-    ''' <summary>A project folder with a veer-off drawing made from the template; a "w" near the runway when asked.</summary>
-    Private Function NewDrawing(ByVal withObstacle As Boolean) As String
-        Dim drawings As String = Path.Combine(Application.StartupPath, "My RSA Projects", gstrprojectfolder, "RSA Drawings")
-        Directory.CreateDirectory(drawings)
-        Dim xl As New Excel.Application
-        Dim wb As Excel.Workbook = xl.Workbooks.Open(Application.StartupPath & "\Template - RSA Side Drawing.xlsx")
-        ' As RSALayout makes it: saved under its name first, written, then handed to the user.
-        wb.SaveAs(Path.Combine(drawings, "Side RSA 09-27.xlsx"))
-        Dim ws As Excel.Worksheet = wb.Worksheets(1)
-        ws.Range("N3").Value = 9000
-        ws.Range("E3").Value = 5
-        ' Column 58 lies 10 ft from the runway edge on the sheet-left side, scanned for runway 09.
-        If withObstacle Then ws.Cells(100, 58).Value = "w"
-        xl.Visible = True
-        Return "Side RSA 09-27.xlsx"
-    End Function
-
     Private Function RiskOfOneLanding(ByVal withObstacle As Boolean) As Object()
         NewScratch()
-        AddAirport(NewDrawing(withObstacle))
+        AddAirport(NewSideDrawing(withObstacle))
         Dim id As Integer = AddOperation("09", "A", "B738", mTime)
         Sql(gdbproject, "INSERT INTO NOD_Probabilities (NOD_ID, P_LDVO, Wingspan) VALUES (?, 0.000002, 117.5)", id)
         gbolAllRSATotProb = False

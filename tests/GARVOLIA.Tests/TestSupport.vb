@@ -1,5 +1,6 @@
 Imports System.Windows.Forms
 Imports Mono.Data.Sqlite
+Imports Excel = Microsoft.Office.Interop.Excel
 
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
@@ -41,6 +42,23 @@ Friend Module TestSupport
     Friend Sub AddWeather(ByVal time As Date)
         Sql(gdbproject, "INSERT INTO Climate ([DateTime], Visibility_km, [Wind Direction_deg], [Wind Speed_kph], [Dry Temp_C], [Wet Temp_C], Ceiling_m) VALUES (?, 10, 90, 10, 15, 10, '3000')", time)
     End Sub
+
+    ''' <summary>A project folder with a veer-off drawing made from the template; a "w" near the runway when asked.</summary>
+    Friend Function NewSideDrawing(ByVal withObstacle As Boolean) As String
+        Dim drawings As String = Path.Combine(Application.StartupPath, "My RSA Projects", gstrprojectfolder, "RSA Drawings")
+        Directory.CreateDirectory(drawings)
+        Dim xl As New Excel.Application
+        Dim wb As Excel.Workbook = xl.Workbooks.Open(Application.StartupPath & "\Template - RSA Side Drawing.xlsx")
+        ' As RSALayout makes it: saved under its name first, written, then handed to the user.
+        wb.SaveAs(Path.Combine(drawings, "Side RSA 09-27.xlsx"))
+        Dim ws As Excel.Worksheet = wb.Worksheets(1)
+        ws.Range("N3").Value = 9000
+        ws.Range("E3").Value = 5
+        ' Column 58 lies 10 ft from the runway edge on the sheet-left side, scanned for runway 09.
+        If withObstacle Then ws.Cells(100, 58).Value = "w"
+        xl.Visible = True
+        Return "Side RSA 09-27.xlsx"
+    End Function
 
     Friend Sub Sql(ByVal database As String, ByVal text As String, ByVal ParamArray values() As Object)
         Scalar(database, text, values)
