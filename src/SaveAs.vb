@@ -31,7 +31,9 @@ Public Class SaveAs
 
         Dim source As DataRow = projects.Select("[Project ID] = " & gnumprojectID)(0)
         Dim copy As DataRow = projects.NewRow()
-        copy.ItemArray = source.ItemArray
+        For Each col As DataColumn In projects.Columns
+            If Not col.AutoIncrement Then copy(col) = source(col)
+        Next
         copy("Project Name") = strName
         copy("File Name") = strName & ".mdb"
         copy("Date File") = Date.Today

@@ -44,18 +44,17 @@ Public Class ViewWeather
         cnProjectDB.Open(gdbproject)
         Dim rsResults As ADODB.Recordset = CreateObject("ADODB.Recordset")
         rsResults.Open("[Climate]", cnProjectDB, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockOptimistic)
+        Dim bolHasRows As Boolean = Not rsResults.EOF
+        rsResults.Close()
 
-        If rsResults.EOF = False Then
+        If bolHasRows Then
             If MessageBox.Show("Current Climate table has records. Erase existing records?", "Database Update", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.No Then
-                rsResults.Close()
                 cnProjectDB.Close()
                 Exit Sub
             End If
-            rsResults.Close()
             For Each strTable As String In {"Climate", "NOD_Probabilities", "RSA_Probabilities", "RSA_Probabilities_Risk"}
                 cnProjectDB.Execute("DELETE * FROM [" & strTable & "]")
             Next
-            rsResults.Open("[Climate]", cnProjectDB, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockOptimistic)
 
             ' The probabilities were removed, so this project's runways are no longer calculated.
             Dim cnMainDB As New ADODB.Connection
@@ -78,22 +77,27 @@ Public Class ViewWeather
             rsRWY.Close()
             cnMainDB.Close()
         End If
+        cnProjectDB.Close()
 
         OpenFileDialog1.InitialDirectory = Application.StartupPath & "\My RSA Projects\" & gstrprojectfolder
         OpenFileDialog1.FileName = ""
         OpenFileDialog1.Title = "Select Excel File Containing Weather Data for " & gstrairportname
         OpenFileDialog1.ShowDialog()
         If OpenFileDialog1.FileName <> "" Then
-            ImportClimate(OpenFileDialog1.FileName, rsResults)
+            ImportClimate(OpenFileDialog1.FileName)
             MessageBox.Show("Records have been imported into project's database.", "Database Update", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End If
-        rsResults.Close()
-        cnProjectDB.Close()
         ShowClimate()
     End Sub
 
     ''' <summary>Adds one Climate row for each row of the Weather sheet that has a date.</summary>
-    Friend Sub ImportClimate(ByVal strFile As String, ByVal rsResults As ADODB.Recordset)
+    Friend Sub ImportClimate(ByVal strFile As String)
+        Dim cnProjectDB As New ADODB.Connection
+        cnProjectDB.Provider = "Microsoft.Jet.OLEDB.4.0"
+        cnProjectDB.Open(gdbproject)
+        Dim rsResults As ADODB.Recordset = CreateObject("ADODB.Recordset")
+        rsResults.Open("[Climate]", cnProjectDB, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockOptimistic)
+
         Dim cnExcel As New ADODB.Connection
         cnExcel.Provider = "Microsoft.ACE.OLEDB.12.0"
         cnExcel.ConnectionString = "Data Source=" & strFile & ";" & "Extended Properties=" & Chr(34) & "Excel 8.0;HDR=yes;IMEX=1" & Chr(34) & ";"
@@ -103,8 +107,9 @@ Public Class ViewWeather
         Do While rsWeather.EOF = False
             If rsWeather.Fields("DateTime").Value.ToString <> "" Then
                 rsResults.AddNew()
+                ' A blank cell leaves the column's default: a Yes/No field takes no null.
                 For Each strColumn As String In mColumns
-                    rsResults.Fields(strColumn).Value = rsWeather.Fields(strColumn).Value
+                    If Not IsDBNull(rsWeather.Fields(strColumn).Value) Then rsResults.Fields(strColumn).Value = rsWeather.Fields(strColumn).Value
                 Next
                 rsResults.Update()
             End If
@@ -112,6 +117,8 @@ Public Class ViewWeather
         Loop
         rsWeather.Close()
         cnExcel.Close()
+        rsResults.Close()
+        cnProjectDB.Close()
     End Sub
 
     Private Sub cmdOpen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOpen.Click

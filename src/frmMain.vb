@@ -16,7 +16,9 @@ Public Class frmMain
         If Disclaimer_Accepted = True Then
             Me.Enabled = True
         Else
-            ' Closing during Load ends the window before it is ever shown.
+            ' Closing during Load ends the window before it is ever shown. Mono ignores Close on a
+            ' disabled window, so it is enabled first.
+            Me.Enabled = True
             Me.Close()
         End If
 

@@ -86,7 +86,11 @@ Friend Module TestSupport
                                         For Each f As Form In Application.OpenForms.Cast(Of Form)().ToArray()
                                             If f.Modal AndAlso f.Visible Then
                                                 Captions.Add(f.Text)
-                                                f.DialogResult = answer
+                                                If answer = DialogResult.OK AndAlso f.AcceptButton IsNot Nothing Then
+                                                    f.AcceptButton.PerformClick()
+                                                Else
+                                                    f.DialogResult = answer
+                                                End If
                                             End If
                                         Next
                                     End Sub
