@@ -67,7 +67,7 @@ Public Class RSALayout
             ' Only the bare file name is stored; the Open buttons rebuild the path from the
             ' project folder. Example: "C:\a\b.xlsx" has its last "\" at 5 and length 11, so Right
             ' takes 6 characters, "b.xlsx".
-            Dim ini_file_name As Integer = InStrRev(OpenFileDialog1.FileName, "\")
+            Dim ini_file_name As Integer = InStrRev(OpenFileDialog1.FileName, IO.Path.DirectorySeparatorChar)
             Dim end_file_name As Integer = Len(OpenFileDialog1.FileName)
 
             On Error GoTo errorhandler1
@@ -158,7 +158,7 @@ line1:
             xlApp.WindowState = Excel.XlWindowState.xlMaximized
             xlApp.Visible = True
 
-            Dim ini_file_name As Integer = InStrRev(OpenFileDialog1.FileName, "\")
+            Dim ini_file_name As Integer = InStrRev(OpenFileDialog1.FileName, IO.Path.DirectorySeparatorChar)
             Dim end_file_name As Integer = Len(OpenFileDialog1.FileName)
 
             On Error GoTo errorhandler1
@@ -203,7 +203,7 @@ line1:
             xlApp.WindowState = Excel.XlWindowState.xlMaximized
             xlApp.Visible = True
 
-            Dim ini_file_name As Integer = InStrRev(SaveFileDialog1.FileName, "\")
+            Dim ini_file_name As Integer = InStrRev(SaveFileDialog1.FileName, IO.Path.DirectorySeparatorChar)
             Dim end_file_name As Integer = Len(SaveFileDialog1.FileName)
             RSA_file_overrunTextBox.Text = Microsoft.VisualBasic.Right(SaveFileDialog1.FileName, end_file_name - ini_file_name)
 
@@ -232,7 +232,7 @@ line1:
             xlApp.WindowState = Excel.XlWindowState.xlMaximized
             xlApp.Visible = True
 
-            Dim ini_file_name As Integer = InStrRev(SaveFileDialog1.FileName, "\")
+            Dim ini_file_name As Integer = InStrRev(SaveFileDialog1.FileName, IO.Path.DirectorySeparatorChar)
             Dim end_file_name As Integer = Len(SaveFileDialog1.FileName)
             RSA_file_undershootTextBox.Text = Microsoft.VisualBasic.Right(SaveFileDialog1.FileName, end_file_name - ini_file_name)
 
@@ -406,7 +406,7 @@ line1:
                 xlBook = xlApp.Workbooks.Open(workbook_RSA)
                 xlApp.ActiveWorkbook.SaveAs(SaveFileDialog1.FileName)
 
-                Dim ini_file_name As Integer = InStrRev(SaveFileDialog1.FileName, "\")
+                Dim ini_file_name As Integer = InStrRev(SaveFileDialog1.FileName, IO.Path.DirectorySeparatorChar)
                 Dim end_file_name As Integer = Len(SaveFileDialog1.FileName)
                 RSA_file_veeroffTextBox.Text = Microsoft.VisualBasic.Right(SaveFileDialog1.FileName, end_file_name - ini_file_name)
 
@@ -576,7 +576,7 @@ line1:
             xlApp = CreateObject("Excel.Application")
             xlBook = xlApp.Workbooks.Open(OpenFileDialog1.FileName)
 
-            Dim ini_file_name As Integer = InStrRev(OpenFileDialog1.FileName, "\")
+            Dim ini_file_name As Integer = InStrRev(OpenFileDialog1.FileName, IO.Path.DirectorySeparatorChar)
             Dim end_file_name As Integer = Len(OpenFileDialog1.FileName)
 
             On Error GoTo errorhandler2

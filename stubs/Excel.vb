@@ -293,7 +293,7 @@ Namespace Global.Microsoft.Office.Interop.Excel
             End Get
         End Property
 
-        ''' <summary>A blank cell reads Nothing, a number Double, a date Date; a string that reads as a number is stored as one.</summary>
+        ''' <summary>A blank cell reads Nothing, a number Double, a date Date; a string that reads as a number is stored as one, unless the cell is formatted as text.</summary>
         Public Property Value As Object
             Get
                 Dim v As XLCellValue = Cell.Value
@@ -310,7 +310,8 @@ Namespace Global.Microsoft.Office.Interop.Excel
                 If v Is Nothing OrElse IsDBNull(v) OrElse (TypeOf v Is String AndAlso CStr(v) = "") Then
                     Cell.Value = Blank.Value
                 ElseIf TypeOf v Is String Then
-                    If Double.TryParse(CStr(v), number) Then Cell.Value = number Else Cell.Value = CStr(v)
+                    ' A cell formatted as text keeps the string.
+                    If Cell.Style.NumberFormat.Format <> "@" AndAlso Double.TryParse(CStr(v), number) Then Cell.Value = number Else Cell.Value = CStr(v)
                 ElseIf TypeOf v Is Date Then
                     Cell.Value = CDate(v)
                 ElseIf TypeOf v Is Boolean Then

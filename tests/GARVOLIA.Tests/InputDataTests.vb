@@ -77,4 +77,36 @@ Public Class InputDataTests
         Assert.Equal(CLng(onTwentySeven), Scalar(gdbproject, "SELECT group_concat(NOD_ID) FROM NOD_Probabilities"))
     End Sub
 
+    <Fact>
+    Public Sub ViewOperationsImportsTheHodSheetAndRejectsABadRunway()
+        NewScratch()
+        AddAirport()
+        Dim folder As String = Path.Combine(Application.StartupPath, "My RSA Projects", gstrprojectfolder)
+        Directory.CreateDirectory(folder)
+        Dim file As String = Path.Combine(folder, "hod.xlsx")
+        Dim xl As New Microsoft.Office.Interop.Excel.Application
+        Dim ws As Microsoft.Office.Interop.Excel.Worksheet = xl.Workbooks.Open(Application.StartupPath & "\Template - HOD Input File.xltx").Worksheets(1)
+        For Each row As Object() In {New Object() {2, "H1", "09", "A"}, New Object() {3, "H2", "27", "D"}, New Object() {4, "H3", "9", "A"}}
+            ws.Cells(row(0), 1).Value = row(1)
+            ws.Cells(row(0), 2).Value = mTime
+            ws.Cells(row(0), 3).Value = row(2)
+            ws.Cells(row(0), 4).Value = row(3)
+            ws.Cells(row(0), 6).Value = "B738"
+        Next
+        xl.ActiveWorkbook.SaveAs(file)
+        xl.Quit()
+        Sql(gdbmainname, "UPDATE RWY_Characteristics SET CTRL_IncProb = 1")
+
+        Using form As New ViewOperations(), answers As New DialogAnswerer(DialogResult.OK) With {.FileName = file}
+            form.Show()
+            form.cmdImportNOD.PerformClick()
+            Assert.Equal("Database Update", answers.Captions.Last())
+        End Using
+        ' The third row's runway is one digit: the import stops there, keeping the rows before it.
+        Assert.Equal("H1|09|A|B738;H2|27|D|B738", Scalar(gdbproject, "SELECT group_concat(USER_ID || '|' || RUNWAY_ID || '|' || BOUND || '|' || AIRCRAFT_TYPE, ';') FROM NOD_Final"))
+        Assert.Equal(mTime, Scalar(gdbproject, "SELECT ACTUAL_DATE FROM NOD_Final WHERE USER_ID = 'H1'"))
+        Assert.Equal(0L, Scalar(gdbmainname, "SELECT count(*) FROM RWY_Characteristics WHERE CTRL_IncProb"))
+        Directory.Delete(folder, True)
+    End Sub
+
 End Class

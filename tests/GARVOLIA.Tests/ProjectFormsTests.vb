@@ -69,4 +69,25 @@ Public Class ProjectFormsTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub RSALayoutNewVeerOffDrawingHoldsLengthAndScaleAndIsStored()
+        NewScratch()
+        AddAirport()
+        Dim drawings As String = Path.Combine(Application.StartupPath, "My RSA Projects", gstrprojectfolder, "RSA Drawings")
+        Directory.CreateDirectory(drawings)
+        Using form As New RSALayout(), answers As New DialogAnswerer(DialogResult.OK) With {.FileName = Path.Combine(drawings, "Side RSA 09-27.xlsx")}
+            form.Show()
+            form.ComboBox1.SelectedIndex = 0
+            form.cmdNewVO.PerformClick()
+        End Using
+        ' The opposite end's row names the drawing; the selected end's row gets it through its binding.
+        Assert.Equal("Side RSA 09-27.xlsx", Scalar(gdbmainname, "SELECT RSA_file_veeroff FROM RWY_Characteristics WHERE RWY_ID = '27'"))
+        Dim xl As New Microsoft.Office.Interop.Excel.Application
+        Dim ws As Microsoft.Office.Interop.Excel.Worksheet = xl.Workbooks.Open(Path.Combine(drawings, "Side RSA 09-27.xlsx")).Worksheets(1)
+        ' ASDA 9000 ft; widths of 250 ft give 5 ft a column.
+        Assert.Equal({9000.0, 5.0, 9.0}, {ws.Range("N3").Value, ws.Range("E3").Value, ws.Range("BI1").Value})
+        xl.Quit()
+        Directory.Delete(Path.GetDirectoryName(drawings), True)
+    End Sub
+
 End Class

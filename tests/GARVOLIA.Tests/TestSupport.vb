@@ -79,6 +79,8 @@ Friend Module TestSupport
     Friend Class DialogAnswerer
         Implements IDisposable
         Public ReadOnly Captions As New List(Of String)
+        ''' <summary>The full name a file dialog is answered with.</summary>
+        Public Property FileName As String
         Private ReadOnly mTimer As New Timer With {.Interval = 50}
 
         Public Sub New(ByVal answer As DialogResult)
@@ -86,7 +88,12 @@ Friend Module TestSupport
                                         For Each f As Form In Application.OpenForms.Cast(Of Form)().ToArray()
                                             If f.Modal AndAlso f.Visible Then
                                                 Captions.Add(f.Text)
-                                                If answer = DialogResult.OK AndAlso f.AcceptButton IsNot Nothing Then
+                                                Dim names = f.Controls.OfType(Of ComboBox)().Where(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
+                                                If FileName IsNot Nothing AndAlso names.Any() Then
+                                                    ' A file dialog: the name is typed and Open or Save clicked.
+                                                    names.First().Text = FileName
+                                                    f.Controls.OfType(Of Button)().First(Function(b) b.Text = "Open" OrElse b.Text = "Save").PerformClick()
+                                                ElseIf answer = DialogResult.OK AndAlso f.AcceptButton IsNot Nothing Then
                                                     f.AcceptButton.PerformClick()
                                                 Else
                                                     f.DialogResult = answer
