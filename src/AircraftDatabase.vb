@@ -9,7 +9,7 @@ Public Class AircraftDatabase
     End Sub
 
     Private Sub cmdSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSave.Click
-        Me.Validate()
+        Me.DataGridView1.EndEdit()
         Me.AircraftBindingSource.EndEdit()
         Me.AircraftTableAdapter.Update(Me.ZENVIREL408_mainDataSet.Aircraft)
     End Sub

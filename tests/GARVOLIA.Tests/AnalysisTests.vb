@@ -63,4 +63,22 @@ Public Class AnalysisTests
         Directory.Delete(folder, True)
     End Sub
 
+    <Fact>
+    Public Sub RunAnalysisComputesFrequencyThenRiskForAllRunways()
+        NewScratch()
+        AddAirport(NewSideDrawing(True))
+        AddOperation("09", "A", "B738", mTime)
+        AddOperation("27", "D", "A320", mTime)
+        AddWeather(mTime)
+        Using form As New RunAnalysis()
+            form.Show()
+            form.cmdIncProb.PerformClick()
+            Assert.Equal(2L, Scalar(gdbproject, "SELECT count(*) FROM NOD_Probabilities"))
+            form.cmdRisk.PerformClick()
+        End Using
+        Assert.Equal("09|1|0;27|0|1", Scalar(gdbproject, "SELECT group_concat(RSA || '|' || (ifnull(P_LDVO, 0) > 0) || '|' || (ifnull(P_TOVO, 0) > 0), ';') FROM (SELECT * FROM RSA_Probabilities_Risk ORDER BY RSA)"))
+        Assert.Equal(2L, Scalar(gdbmainname, "SELECT count(*) FROM RWY_Characteristics WHERE CTRL_Verify_Inputs AND CTRL_IncProb AND CTRL_TotProbRisk"))
+        Directory.Delete(Path.Combine(Application.StartupPath, "My RSA Projects", gstrprojectfolder), True)
+    End Sub
+
 End Class

@@ -31,19 +31,6 @@ Public Class InputDataTests
     End Sub
 
     <Fact>
-    Public Sub VerifyInputPassesValidOperationsAndMarksRunways()
-        NewScratch()
-        AddAirport()
-        AddOperation("09", "A", "B738", mTime)
-        AddOperation("27", "D", "B738", mTime)
-        AddWeather(mTime)
-        gbolAllRWYIncProb = True
-        General.Verify_Input()
-        Assert.True(gbolVerifyInput)
-        Assert.Equal(2L, Scalar(gdbmainname, "SELECT count(*) FROM RWY_Characteristics WHERE CTRL_Verify_Inputs"))
-    End Sub
-
-    <Fact>
     Public Sub IncProbNew2VOWritesProbabilityOrFlagsMissingData()
         NewScratch()
         AddAirport()

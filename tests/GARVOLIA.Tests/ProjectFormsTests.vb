@@ -90,4 +90,18 @@ Public Class ProjectFormsTests
         Directory.Delete(Path.GetDirectoryName(drawings), True)
     End Sub
 
+    <Fact>
+    Public Sub AircraftDatabaseSavesAddedEditedAndDeletedTypes()
+        NewScratch()
+        Using form As New AircraftDatabase()
+            form.Show()
+            Dim aircraft As DataTable = form.ZENVIREL408_mainDataSet.Aircraft
+            aircraft.Rows.Add("ZZZZ", "ZZ1", 40000, 60, "L2T", True, 3000, 3500)
+            aircraft.Rows.Find("B738")("Wingspan") = 112.6
+            aircraft.Rows.Find("C172").Delete()
+            form.cmdSave.PerformClick()
+        End Using
+        Assert.Equal("B738 112.6|ZZZZ 60.0", Scalar(gdbmainname, "SELECT group_concat(ICAO_Code || ' ' || Wingspan, '|') FROM Aircraft WHERE ICAO_Code IN ('B738', 'ZZZZ', 'C172')"))
+    End Sub
+
 End Class
