@@ -65,7 +65,8 @@ Public Class OutputTests
         General.OutputAirportNew("Risk")
         Assert.True(File.Exists(Path.Combine(folder, "Airport Summary-Risk - " & gstrprojectfolder & ".xlsx")))
         ' LDVO over the airport: landings 1E-7, 1E-7, 3E-6 on 09 and 1E-6 on 27; 1 of 4 above the TLS.
-        Assert.Equal("1.0500e-06|25.00|4|1|5", Scalar(gdbmainname, "SELECT printf('%.4e|%.2f|%d|%d|%d', LDVO_prob_risk, LDVO_OATLS_risk, LDVO_NOD, TOVO_NOD, Total_NOD) FROM Airport_ProbResults WHERE [Project ID] = 1"))
+        ' TOVO: the one take-off, above the TLS.
+        Assert.Equal("1.0500e-06|25.00|100.0|4|1|5", Scalar(gdbmainname, "SELECT printf('%.4e|%.2f|%.1f|%d|%d|%d', LDVO_prob_risk, LDVO_OATLS_risk, TOVO_OATLS_risk, LDVO_NOD, TOVO_NOD, Total_NOD) FROM Airport_ProbResults WHERE [Project ID] = 1"))
         Directory.Delete(folder, True)
     End Sub
 
