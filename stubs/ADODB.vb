@@ -11,7 +11,6 @@ Namespace Global.ADODB
     Public Enum CursorTypeEnum
         adOpenUnspecified = -1
         adOpenForwardOnly = 0
-        adOpenKeyset = 1
         adOpenDynamic = 2
         adOpenStatic = 3
     End Enum
@@ -19,7 +18,6 @@ Namespace Global.ADODB
     Public Enum LockTypeEnum
         adLockUnspecified = -1
         adLockReadOnly = 1
-        adLockPessimistic = 2
         adLockOptimistic = 3
     End Enum
 

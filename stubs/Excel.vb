@@ -16,20 +16,16 @@ Namespace Global.Microsoft.Office.Interop.Excel
 
     Public Enum XlWindowState
         xlMaximized = -4137
-        xlMinimized = -4140
         xlNormal = -4143
     End Enum
 
     Public Enum XlBordersIndex
         xlEdgeLeft = 7
-        xlEdgeTop = 8
-        xlEdgeBottom = 9
         xlEdgeRight = 10
     End Enum
 
     Public Enum XlLineStyle
         xlContinuous = 1
-        xlLineStyleNone = -4142
     End Enum
 
     Public Enum XlFileFormat
@@ -201,10 +197,7 @@ Namespace Global.Microsoft.Office.Interop.Excel
             End Set
         End Property
 
-        Public Property StandardWidth As Double
-            Get
-                Return Ws.ColumnWidth
-            End Get
+        Public WriteOnly Property StandardWidth As Double
             Set(ByVal value As Double)
                 Ws.ColumnWidth = value
             End Set
@@ -323,10 +316,7 @@ Namespace Global.Microsoft.Office.Interop.Excel
             End Set
         End Property
 
-        Public Property ColumnWidth As Double
-            Get
-                Return mSheet.Ws.Column(mCol).Width
-            End Get
+        Public WriteOnly Property ColumnWidth As Double
             Set(ByVal value As Double)
                 mSheet.Ws.Column(mCol).Width = value
                 mSheet.Book.Dirty = True
@@ -341,12 +331,7 @@ Namespace Global.Microsoft.Office.Interop.Excel
 
         Friend Sub SetBorder(ByVal index As XlBordersIndex, ByVal style As XlLineStyle)
             Dim line As XLBorderStyleValues = If(style = XlLineStyle.xlContinuous, XLBorderStyleValues.Thin, XLBorderStyleValues.None)
-            Select Case index
-                Case XlBordersIndex.xlEdgeLeft : Cell.Style.Border.LeftBorder = line
-                Case XlBordersIndex.xlEdgeRight : Cell.Style.Border.RightBorder = line
-                Case XlBordersIndex.xlEdgeTop : Cell.Style.Border.TopBorder = line
-                Case Else : Cell.Style.Border.BottomBorder = line
-            End Select
+            If index = XlBordersIndex.xlEdgeLeft Then Cell.Style.Border.LeftBorder = line Else Cell.Style.Border.RightBorder = line
             mSheet.Book.Dirty = True
         End Sub
 
@@ -354,10 +339,8 @@ Namespace Global.Microsoft.Office.Interop.Excel
         Public Sub Delete(Optional ByVal Shift As Object = Nothing)
             If mKind = RangeKind.Row Then
                 mSheet.Ws.Row(mRow).Delete()
-            ElseIf mKind = RangeKind.Column Then
-                mSheet.Ws.Column(mCol).Delete()
             Else
-                Cell.Delete(XLShiftDeletedCells.ShiftCellsUp)
+                mSheet.Ws.Column(mCol).Delete()
             End If
             mSheet.Book.Dirty = True
         End Sub

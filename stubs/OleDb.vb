@@ -6,7 +6,6 @@ Imports Mono.Data.Sqlite
 Namespace Global.System.Data.OleDb
 
     Public Class OleDbConnection
-        Implements IDisposable
         Public Property ConnectionString As String
         Friend Db As SqliteConnection
 
@@ -27,10 +26,6 @@ Namespace Global.System.Data.OleDb
         Public Sub Close()
             If Db IsNot Nothing Then Db.Dispose()
             Db = Nothing
-        End Sub
-
-        Public Sub Dispose() Implements IDisposable.Dispose
-            Close()
         End Sub
     End Class
 
