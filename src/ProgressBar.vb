@@ -10,4 +10,9 @@ Public Class ProgressBar
         Me.Refresh()
     End Sub
 
+    ' A new Value, Maximum or Step invalidates the bar; it is painted at once.
+    Private Sub ProgressBar1_Invalidated(ByVal sender As Object, ByVal e As System.Windows.Forms.InvalidateEventArgs) Handles ProgressBar1.Invalidated
+        ProgressBar1.Update()
+    End Sub
+
 End Class
