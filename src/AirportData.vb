@@ -30,6 +30,7 @@ Public Class AirportData
     End Sub
 
     Private Sub AirportData_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        ConvertBindingsAsNet(Me)
         'For table Project_Characteristics and related table(s)
         Project_CharacteristicsTableAdapter.Fill(Me.ZENVIREL408_mainDataSet.Project_Characteristics)
         RWY_CharacteristicsTableAdapter.Fill(Me.ZENVIREL408_mainDataSet.RWY_Characteristics)
@@ -38,6 +39,8 @@ Public Class AirportData
         ' row. The flag is cleared so that reopening the form does not add a second row.
         If gbolNewProject = True Then
             Project_CharacteristicsBindingSource.AddNew()
+            ' Mono stays on the current row after AddNew; .NET moves to the new one.
+            Project_CharacteristicsBindingSource.Position = Project_CharacteristicsBindingSource.Count - 1
             ' Setting this bound text raises Project_IDTextBox_TextChanged, which also re-filters
             ' the runway rows.
             Project_IDTextBox.Text = gnumprojectID
@@ -129,6 +132,8 @@ Public Class AirportData
             Exit Sub
         End If
 
+        ' Writes the computed LDA, which Mono's EndEdit does not.
+        Me.Validate()
         Me.RWY_CharacteristicsBindingSource.EndEdit()
         Me.RWY_CharacteristicsTableAdapter.Update(Me.ZENVIREL408_mainDataSet.RWY_Characteristics)
         Me.RWY_CharacteristicsTableAdapter.Fill(Me.ZENVIREL408_mainDataSet.RWY_Characteristics)
@@ -166,6 +171,8 @@ Public Class AirportData
         cmdDone.Enabled = False
 
         RWY_CharacteristicsBindingSource.AddNew()
+        ' Mono stays on the current row after AddNew; .NET moves to the new one.
+        RWY_CharacteristicsBindingSource.Position = RWY_CharacteristicsBindingSource.Count - 1
 
         ' The new runway takes the current project ID so it passes the runway filter and belongs
         ' to this project.

@@ -19,19 +19,52 @@ Partial Module General
         For Each ctl As Control In container.Controls
             For Each b As Binding In ctl.DataBindings
                 Try
+                    ' In one edit of the row, which the caller's EndEdit ends: on Mono a row's
+                    ' change otherwise refreshes the boxes not yet written.
+                    If b.BindingManagerBase.Position >= 0 Then b.BindingManagerBase.Current.BeginEdit()
                     b.WriteValue()
                 Catch ex As ArgumentException
-                    ' As in .NET, an empty box writes a null and text that does not convert is
-                    ' not written.
-                    If Convert.ToString(CallByName(ctl, b.PropertyName, CallType.Get)) = "" Then
-                        b.BindingManagerBase.GetItemProperties()(b.BindingMemberInfo.BindingField).SetValue(b.BindingManagerBase.Current, DBNull.Value)
-                    End If
+                    ' As in .NET, text that does not convert is not written.
                 End Try
             Next
             ValidateBindings(ctl)
         Next
         Return True
     End Function
+
+    ''' <summary>
+    ''' Converts a window's bound values as .NET does and Mono does not: in the designer's formats,
+    ''' an empty box writes a null instead of holding the focus, a Boolean is a check box's
+    ''' CheckState (a null Indeterminate), and a failed conversion does not stop the others.
+    ''' </summary>
+    Sub ConvertBindingsAsNet(ByVal container As Control)
+        For Each ctl As Control In container.Controls
+            For Each b As Binding In ctl.DataBindings
+                ' Mono's Binding drops the designer's formattingEnabled argument.
+                b.FormattingEnabled = True
+                AddHandler b.Parse, AddressOf ParseAsNet
+                AddHandler b.Format, AddressOf FormatAsNet
+            Next
+            ConvertBindingsAsNet(ctl)
+        Next
+    End Sub
+
+    Private Sub ParseAsNet(ByVal sender As Object, ByVal e As ConvertEventArgs)
+        If TypeOf e.Value Is CheckState Then
+            e.Value = If(e.Value = CheckState.Indeterminate, DBNull.Value, e.Value = CheckState.Checked)
+        ElseIf Convert.ToString(e.Value) = "" And e.DesiredType IsNot GetType(String) Then
+            e.Value = DBNull.Value
+        ElseIf e.DesiredType Is GetType(Double) Then
+            ' A number shown in its format, "9,000" or "1.0E-006", reads back as in .NET.
+            e.Value = Double.Parse(e.Value, Globalization.NumberStyles.Any)
+        End If
+    End Sub
+
+    Private Sub FormatAsNet(ByVal sender As Object, ByVal e As ConvertEventArgs)
+        If e.DesiredType Is GetType(CheckState) Then
+            e.Value = If(IsDBNull(e.Value), CheckState.Indeterminate, If(e.Value, CheckState.Checked, CheckState.Unchecked))
+        End If
+    End Sub
 
     Function GetConnectionStringMainDatabase() As String
         Return "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & gdbmainname

@@ -31,10 +31,13 @@ cancel:
     End Sub
 
     Private Sub NewProject_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        ConvertBindingsAsNet(Me)
         Me.ProjectsTableAdapter.Fill(Me.ZENVIREL408_mainDataSet.Projects)
         ' The blank row is what the text boxes edit. Create stays disabled until the name is
         ' typed.
         Me.ProjectsBindingSource.AddNew()
+        ' Mono stays on the current row after AddNew; .NET moves to the new one.
+        Me.ProjectsBindingSource.Position = Me.ProjectsBindingSource.Count - 1
         Me.cmdCreateProject.Enabled = False
     End Sub
     

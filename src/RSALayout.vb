@@ -23,6 +23,7 @@ Public Class RSALayout
     End Sub
 
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        ConvertBindingsAsNet(Me)
 
         ' Loads every runway row, then the filter shows only those of the current project.
         Me.RWY_CharacteristicsTableAdapter.Fill(Me.ZENVIREL408_mainDataSet.RWY_Characteristics)

@@ -111,8 +111,9 @@ Namespace Global.System.Data.OleDb
                                    dataTable.Rows.Add(row)
                                    count += 1
                                End While
-                               dataTable.EndLoadData()
+                               ' Accepted before the load ends, so what its ListChanged starts sees stored rows.
                                dataTable.AcceptChanges()
+                               dataTable.EndLoadData()
                            End Using
                            Return count
                        End Function)

@@ -4,8 +4,9 @@ Imports System.Windows.Forms
 Public Class ProjectFormsTests
 
     <Fact>
-    Public Sub NewProjectCreatesRowFolderDatabaseAndLoadsIt()
+    Public Sub NewProjectAddsRowFolderDatabaseBesideOthersAndLoadsIt()
         NewScratch()
+        Sql(gdbmainname, "INSERT INTO Projects ([Project Name], [Airport Name]) VALUES ('First', 'First Field')")
         gdbproject = ""
         Dim name As String = "Proj" & Guid.NewGuid().ToString("N").Substring(0, 8)
         Dim folder As String = Path.Combine(Application.StartupPath, "My RSA Projects", name)
@@ -17,7 +18,9 @@ Public Class ProjectFormsTests
             Assert.Single(answers.Captions)
         End Using
         Dim id As Object = Scalar(gdbmainname, "SELECT [Project ID] FROM Projects WHERE [Project Name] = ?", name)
+        Assert.Equal(2L, id)
         Assert.Equal(CLng(gnumprojectID), id)
+        Assert.Equal("First", Scalar(gdbmainname, "SELECT [Project Name] FROM Projects WHERE [Project ID] = 1"))
         Assert.Equal(name, gstrprojectfolder)
         Assert.Equal("Test Field", gstrairportname)
         Assert.Equal(Application.StartupPath & "\My RSA Projects\" & name & "\" & name & ".mdb", gdbproject)
@@ -38,23 +41,45 @@ Public Class ProjectFormsTests
     End Sub
 
     <Fact>
-    Public Sub AirportDataSaveRunwayComputesLdaAndRejectsShortId()
+    Public Sub AirportDataAddsRunwaysWithLdaAndRejectsShortId()
         NewScratch(3)
         Sql(gdbmainname, "INSERT INTO Project_Characteristics ([Project ID], Growth, TLS) VALUES (3, 2.5, 0.000001)")
         Using form As New AirportData(), answers As New DialogAnswerer(DialogResult.OK)
             form.Show()
             form.cmdAddRWY.PerformClick()
-            form.RWY_IDTextBox.Text = "9"
+            form.RWY_IDTextBox.Text = "09"
             form.ASDATextBox.Text = "9000"
             form.DispThrTextBox.Text = "1000"
             form.cmdSaveRWY.PerformClick()
-            Assert.Equal({"Database requirement"}, answers.Captions)
-            Assert.Equal(0L, Scalar(gdbmainname, "SELECT count(*) FROM RWY_Characteristics"))
 
-            form.RWY_IDTextBox.Text = "09"
+            ' A blank threshold counts as 0; a 1-character ID is refused until corrected.
+            form.cmdAddRWY.PerformClick()
+            form.RWY_IDTextBox.Text = "2"
+            form.ASDATextBox.Text = "8800"
+            form.cmdSaveRWY.PerformClick()
+            Assert.Equal({"Database requirement"}, answers.Captions)
+            Assert.Equal(1L, Scalar(gdbmainname, "SELECT count(*) FROM RWY_Characteristics"))
+            form.RWY_IDTextBox.Text = "27"
             form.cmdSaveRWY.PerformClick()
         End Using
-        Assert.Equal("3|09|9000.0|1000.0|8000.0", Scalar(gdbmainname, "SELECT [Project ID] || '|' || RWY_ID || '|' || ASDA || '|' || DispThr || '|' || LDA FROM RWY_Characteristics"))
+        Assert.Equal("3|09|9000.0|1000.0|8000.0 3|27|8800.0|0.0|8800.0", Scalar(gdbmainname, "SELECT group_concat([Project ID] || '|' || RWY_ID || '|' || ASDA || '|' || DispThr || '|' || LDA, ' ') FROM (SELECT * FROM RWY_Characteristics ORDER BY RWY_ID)"))
+    End Sub
+
+    <Fact>
+    Public Sub AirportDataShowsStoredProjectAndDoneSavesTypedValues()
+        NewScratch(3)
+        Sql(gdbmainname, "INSERT INTO Project_Characteristics ([Project ID], Airport_Elevation, Growth, TLS) VALUES (1, 10, 2.5, 0.000001), (3, 20, 2.5, 0.000001)")
+        Using form As New AirportData()
+            form.Show()
+            Assert.Equal({"3", "20"}, {form.Project_IDTextBox.Text, form.Airport_ElevationTextBox.Text})
+            form.AnalystTextBox.Text = "Tester"
+            form.Airport_ElevationTextBox.Text = ""
+            form.Apt_Annual_VolumeTextBox.Text = "150,000"
+            form.Airport_HubCheckBox.Checked = True
+            form.cmdDone.PerformClick()
+            Assert.False(form.Visible)
+        End Using
+        Assert.Equal("Tester||150000.0|1|0", Scalar(gdbmainname, "SELECT Analyst || '|' || ifnull(Airport_Elevation, '') || '|' || Apt_Annual_Volume || '|' || Airport_Hub || '|' || Airport_Commuter_Op FROM Project_Characteristics WHERE [Project ID] = 3"))
     End Sub
 
     <Fact>
