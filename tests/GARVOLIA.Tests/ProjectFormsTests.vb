@@ -116,17 +116,20 @@ Public Class ProjectFormsTests
     End Sub
 
     <Fact>
-    Public Sub AircraftDatabaseSavesAddedEditedAndDeletedTypes()
+    Public Sub AircraftDatabaseShowsTypesAndSavesAddedEditedAndDeletedOnes()
         NewScratch()
         Using form As New AircraftDatabase()
             form.Show()
-            Dim aircraft As DataTable = form.ZENVIREL408_mainDataSet.Aircraft
-            aircraft.Rows.Add("ZZZZ", "ZZ1", 40000, 60, "L2T", True, 3000, 3500)
-            aircraft.Rows.Find("B738")("Wingspan") = 112.6
-            aircraft.Rows.Find("C172").Delete()
+            Dim rows = form.DataGridView1.Rows.Cast(Of DataGridViewRow)()
+            Assert.Equal(Scalar(gdbmainname, "SELECT count(*) FROM Aircraft"), CLng(rows.Count(Function(r) Not r.IsNewRow)))
+            Dim b738 As DataGridViewRow = rows.First(Function(r) "B738".Equals(r.Cells(0).Value))
+            Assert.Equal(Scalar(gdbmainname, "SELECT MTOW FROM Aircraft WHERE ICAO_Code = 'B738'"), b738.Cells("MTOWDataGridViewTextBoxColumn").Value)
+            b738.Cells("WingspanDataGridViewTextBoxColumn").Value = 112.6
+            form.DataGridView1.Rows.Remove(rows.First(Function(r) "C172".Equals(r.Cells(0).Value)))
+            form.DataGridView1.Rows.Add("ZZZZ", "ZZ1", 40000.0, 60.0, "L2T", True, 3000.0, 3500.0)
             form.cmdSave.PerformClick()
         End Using
-        Assert.Equal("B738 112.6|ZZZZ 60.0", Scalar(gdbmainname, "SELECT group_concat(ICAO_Code || ' ' || Wingspan, '|') FROM Aircraft WHERE ICAO_Code IN ('B738', 'ZZZZ', 'C172')"))
+        Assert.Equal("B738 112.6 0|ZZZZ 60.0 1", Scalar(gdbmainname, "SELECT group_concat(ICAO_Code || ' ' || Wingspan || ' ' || Commuter, '|') FROM Aircraft WHERE ICAO_Code IN ('B738', 'ZZZZ', 'C172')"))
     End Sub
 
 End Class
