@@ -338,6 +338,12 @@ line1:
 
     End Sub
 
+    ' Mono's runway list drops its selection when the rows are reloaded; .NET keeps the current
+    ' runway selected.
+    Private Sub RWY_CharacteristicsBindingSource_ListChanged(ByVal sender As Object, ByVal e As System.ComponentModel.ListChangedEventArgs) Handles RWY_CharacteristicsBindingSource.ListChanged
+        If e.ListChangedType = System.ComponentModel.ListChangedType.Reset Then ComboBox1.SelectedIndex = RWY_CharacteristicsBindingSource.Position
+    End Sub
+
     Private Sub chkICAO_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkICAO.CheckedChanged
 
         If chkICAO.Checked = True Then

@@ -81,4 +81,23 @@ Public Class AnalysisTests
         Directory.Delete(Path.Combine(Application.StartupPath, "My RSA Projects", gstrprojectfolder), True)
     End Sub
 
+    <Fact>
+    Public Sub RunAnalysisOfIndividualRunwayRunsTheShownRunwayOnly()
+        NewScratch()
+        AddAirport(NewSideDrawing(False))
+        AddOperation("09", "A", "B738", mTime)
+        AddOperation("27", "D", "A320", mTime)
+        AddWeather(mTime)
+        Using form As New RunAnalysis()
+            form.Show()
+            form.RadioButton2.Checked = True
+            form.cmdIncProb.PerformClick()
+            form.RadioButton3.Checked = True
+            form.cmdRisk.PerformClick()
+        End Using
+        Assert.Equal("09", Scalar(gdbproject, "SELECT group_concat(RUNWAY_ID) FROM NOD_Probabilities JOIN NOD_Final USING (NOD_ID)"))
+        Assert.Equal("09", Scalar(gdbproject, "SELECT group_concat(RSA) FROM RSA_Probabilities_Risk"))
+        Directory.Delete(Path.Combine(Application.StartupPath, "My RSA Projects", gstrprojectfolder), True)
+    End Sub
+
 End Class

@@ -101,8 +101,8 @@ Public Class ProjectFormsTests
         Dim drawings As String = Path.Combine(Application.StartupPath, "My RSA Projects", gstrprojectfolder, "RSA Drawings")
         Directory.CreateDirectory(drawings)
         Using form As New RSALayout(), answers As New DialogAnswerer(DialogResult.OK) With {.FileName = Path.Combine(drawings, "Side RSA 09-27.xlsx")}
+            ' On the runway the list shows when the window opens, 09.
             form.Show()
-            form.ComboBox1.SelectedIndex = 0
             form.cmdNewVO.PerformClick()
         End Using
         ' The opposite end's row names the drawing; the selected end's row gets it through its binding.
