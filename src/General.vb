@@ -18,14 +18,11 @@ Partial Module General
     Function ValidateBindings(ByVal container As Control) As Boolean
         For Each ctl As Control In container.Controls
             For Each b As Binding In ctl.DataBindings
-                Try
-                    ' In one edit of the row, which the caller's EndEdit ends: on Mono a row's
-                    ' change otherwise refreshes the boxes not yet written.
-                    If b.BindingManagerBase.Position >= 0 Then b.BindingManagerBase.Current.BeginEdit()
-                    b.WriteValue()
-                Catch ex As ArgumentException
-                    ' As in .NET, text that does not convert is not written.
-                End Try
+                ' In one edit of the row, which the caller's EndEdit ends: on Mono a row's change
+                ' otherwise refreshes the boxes not yet written. Text that does not convert is not
+                ' written, as in .NET, since ConvertBindingsAsNet enables formatting.
+                If b.BindingManagerBase.Position >= 0 Then b.BindingManagerBase.Current.BeginEdit()
+                b.WriteValue()
             Next
             ValidateBindings(ctl)
         Next
