@@ -15,17 +15,29 @@ Partial Module General
     ''' Writes the bound values of a window's controls to their data sources, as Validate does;
     ''' Mono's ContainerControl.Validate does not, so the windows that save bound text call this.
     ''' </summary>
-    Function ValidateBindings(ByVal container As Control) As Boolean
+    Function ValidateBindings(ByVal container As Control, Optional ByVal edited As List(Of DataRowView) = Nothing) As Boolean
+        Dim outermost As Boolean = edited Is Nothing
+        If outermost Then edited = New List(Of DataRowView)
         For Each ctl As Control In container.Controls
             For Each b As Binding In ctl.DataBindings
                 ' In one edit of the row, which the caller's EndEdit ends: on Mono a row's change
                 ' otherwise refreshes the boxes not yet written. Text that does not convert is not
                 ' written, as in .NET, since ConvertBindingsAsNet enables formatting.
-                If b.BindingManagerBase.Position >= 0 Then b.BindingManagerBase.Current.BeginEdit()
+                If b.BindingManagerBase.Position >= 0 Then
+                    b.BindingManagerBase.Current.BeginEdit()
+                    edited.Add(b.BindingManagerBase.Current)
+                End If
                 b.WriteValue()
             Next
-            ValidateBindings(ctl)
+            ValidateBindings(ctl, edited)
         Next
+        ' A stored row whose boxes all hold its values stays unchanged, as .NET leaves it, so that
+        ' saving does not write back values that another window has since stored.
+        If outermost Then
+            For Each view As DataRowView In edited.Distinct()
+                If Not view.IsNew AndAlso view.Row.Table.Columns.Cast(Of DataColumn).All(Function(c) Convert.ToString(view.Row(c, DataRowVersion.Proposed)) = Convert.ToString(view.Row(c, DataRowVersion.Current))) Then view.CancelEdit()
+            Next
+        End If
         Return True
     End Function
 

@@ -68,10 +68,17 @@ Public Class ProjectFormsTests
     <Fact>
     Public Sub AirportDataShowsStoredProjectAndDoneSavesTypedValues()
         NewScratch(3)
-        Sql(gdbmainname, "INSERT INTO Project_Characteristics ([Project ID], Airport_Elevation, Growth, TLS) VALUES (1, 10, 2.5, 0.000001), (3, 20, 2.5, 0.000001)")
+        AddAirport()
+        Sql(gdbmainname, "INSERT INTO Project_Characteristics ([Project ID], Airport_Elevation, Growth, TLS) VALUES (1, 10, 2.5, 0.000001)")
         Using form As New AirportData()
             form.Show()
-            Assert.Equal({"3", "20"}, {form.Project_IDTextBox.Text, form.Airport_ElevationTextBox.Text})
+            Assert.Equal({"3", "100"}, {form.Project_IDTextBox.Text, form.Airport_ElevationTextBox.Text})
+            ' RSA Geometric Layout, opened meanwhile, stores a width that Done must not overwrite.
+            Using layout As New RSALayout()
+                layout.Show()
+                layout.Side_RSA_right_widthTextBox.Text = "400"
+                layout.cmdDone.PerformClick()
+            End Using
             form.AnalystTextBox.Text = "Tester"
             form.Airport_ElevationTextBox.Text = ""
             form.Apt_Annual_VolumeTextBox.Text = "150,000"
@@ -80,6 +87,7 @@ Public Class ProjectFormsTests
             Assert.False(form.Visible)
         End Using
         Assert.Equal("Tester||150000.0|1|0", Scalar(gdbmainname, "SELECT Analyst || '|' || ifnull(Airport_Elevation, '') || '|' || Apt_Annual_Volume || '|' || Airport_Hub || '|' || Airport_Commuter_Op FROM Project_Characteristics WHERE [Project ID] = 3"))
+        Assert.Equal(400.0, CDbl(Scalar(gdbmainname, "SELECT Side_RSA_right_width FROM RWY_Characteristics WHERE RWY_ID = '09'")))
     End Sub
 
     <Fact>
