@@ -79,14 +79,14 @@ Public Class ProjectFormsTests
                 layout.Side_RSA_right_widthTextBox.Text = "400"
                 layout.cmdDone.PerformClick()
             End Using
-            form.AnalystTextBox.Text = "Tester"
+            form.AnalystTextBox.Text = "Typed Analyst"
             form.Airport_ElevationTextBox.Text = ""
             form.Apt_Annual_VolumeTextBox.Text = "150,000"
             form.Airport_HubCheckBox.Checked = True
             form.cmdDone.PerformClick()
             Assert.False(form.Visible)
         End Using
-        Assert.Equal("Tester||150000.0|1|0", Scalar(gdbmainname, "SELECT Analyst || '|' || ifnull(Airport_Elevation, '') || '|' || Apt_Annual_Volume || '|' || Airport_Hub || '|' || Airport_Commuter_Op FROM Project_Characteristics WHERE [Project ID] = 3"))
+        Assert.Equal("Typed Analyst||150000.0|1|0", Scalar(gdbmainname, "SELECT Analyst || '|' || ifnull(Airport_Elevation, '') || '|' || Apt_Annual_Volume || '|' || Airport_Hub || '|' || Airport_Commuter_Op FROM Project_Characteristics WHERE [Project ID] = 3"))
         Assert.Equal(400.0, CDbl(Scalar(gdbmainname, "SELECT Side_RSA_right_width FROM RWY_Characteristics WHERE RWY_ID = '09'")))
     End Sub
 
