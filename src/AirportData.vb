@@ -66,7 +66,8 @@ Public Class AirportData
 
     Private Sub Project_IDTextBox_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Project_IDTextBox.TextChanged
         'For table Project_Characteristics and related table(s)
-        RWY_CharacteristicsBindingSource.Filter = "[Project ID] = " & Me.Project_IDTextBox.Text
+        ' Val keeps the filter whole while the box is blank, as for a new project row.
+        RWY_CharacteristicsBindingSource.Filter = "[Project ID] = " & Val(Me.Project_IDTextBox.Text)
         ' Only values already committed to the Project_Characteristics rows are written here.
         ' Bound text reaches a row when it is validated.
         Me.Project_CharacteristicsTableAdapter.Update(Me.ZENVIREL408_mainDataSet)
@@ -98,9 +99,10 @@ Public Class AirportData
 
     Private Sub cmdSaveRWY_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSaveRWY.Click
         Me.Validate()
-        ' An empty RWY ID works as a cancel. The fields lock and the other buttons come back, but
-        ' nothing is written to the database.
+        ' An empty RWY ID works as a cancel. The fields lock and the other buttons come back, the
+        ' added or edited row is dropped, and nothing is written to the database.
         If RWY_IDTextBox.Text = "" Then
+            RWY_CharacteristicsBindingSource.CancelEdit()
             RWY_IDTextBox.Enabled = False
             ASDATextBox.Enabled = False
             LDATextBox.Enabled = False
@@ -121,6 +123,11 @@ Public Class AirportData
 
         ' LDA is always recalculated from the other two fields, never typed. For example, an ASDA
         ' of 9,000 with a displaced threshold of 1,000 gives an LDA of 8,000.
+        If Not IsNumeric(ASDATextBox.Text) Or Not IsNumeric(DispThrTextBox.Text) Then
+            MessageBox.Show("ASDA and displaced threshold must be numbers.", "Database requirement", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            ASDATextBox.Focus()
+            Exit Sub
+        End If
         LDATextBox.Text = ASDATextBox.Text - DispThrTextBox.Text
 
         ' This check runs after LDA is computed. It looks only at length, so any ID of two or more
@@ -187,7 +194,7 @@ Public Class AirportData
     Private Sub cmdDeleteRWY_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdDeleteRWY.Click
         Dim Confirm As Windows.Forms.DialogResult
         Confirm = MessageBox.Show("Runway " & RWY_IDTextBox.Text & " will be permanently deleted from the project database. Continue?", "Database change", MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation)
-        If Confirm = Windows.Forms.DialogResult.Yes Then
+        If Confirm = Windows.Forms.DialogResult.Yes And RWY_CharacteristicsBindingSource.Count > 0 Then
             ' The row is removed locally first. Update then sends the delete, and the refill shows
             ' the stored runways.
             RWY_CharacteristicsBindingSource.RemoveCurrent()

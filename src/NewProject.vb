@@ -61,6 +61,8 @@ cancel:
         File_NameTextBox.Text = Project_NameTextBox.Text & ".mdb"
         ' Date and file name are set first so they are saved with the new row.
         ProjectsBindingNavigatorSaveItem.PerformClick()
+        ' A row still unsaved means the save failed; the suggested name waits for another Create.
+        If Me.ZENVIREL408_mainDataSet.HasChanges() Then Exit Sub
 
         If Not Directory.Exists(Application.StartupPath & "\My RSA Projects\" & gstrprojectfolder) Then
             Directory.CreateDirectory(Application.StartupPath & "\My RSA Projects\" & gstrprojectfolder)

@@ -357,7 +357,8 @@ line1:
 
     Private Sub cmdNewVO_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdNewVO.Click
 
-        If Side_RSA_right_widthTextBox.Text = "" Or Side_RSA_left_widthTextBox.Text = "" Then
+        ' An empty width is no number either.
+        If Not IsNumeric(Side_RSA_right_widthTextBox.Text) Or Not IsNumeric(Side_RSA_left_widthTextBox.Text) Then
 
             MessageBox.Show("Lateral OFA Distance is missing.", "Data required", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
 
@@ -447,8 +448,8 @@ line1:
                     ' The wider side divided by E3 rounds to at most 58, so i_col cannot fall
                     ' below 3. Column BI, labelled above, is column 61, the base for i_col. With
                     ' E3 = 10, a right width of 400 gives i_col 61 - 40 = 21 and a left width of
-                    ' 500 gives j_col 50 + 67 = 117. Math.Round rounds halves to even. Text that
-                    ' does not convert to a number throws here, unlike the Val calls above.
+                    ' 500 gives j_col 50 + 67 = 117. Math.Round rounds halves to even. Both widths
+                    ' were checked to be numbers before the dialog.
                     i_col = Math.Max(61 - Math.Round(Side_RSA_right_widthTextBox.Text / xlsheet2.Range("E3").Value, 0), 3)
                     j_col = Math.Max(Math.Round(Side_RSA_left_widthTextBox.Text / xlsheet2.Range("E3").Value, 0) + 67, 3)
 

@@ -25,9 +25,8 @@ Public Class RunAnalysis
             Dim DS As New DataSet()
             'populate the combo box
             DA.Fill(DS, "RWY_Characteristics")
-            ' Both combo boxes are bound to the same DefaultView, so they share one
-            ' CurrencyManager in the form's BindingContext. Picking a runway in one moves the
-            ' selection in the other.
+            ' The second combo box gets a view of its own, so that each keeps its own runway in
+            ' the form's BindingContext.
             ComboBox1.DataSource = (DS.Tables("RWY_Characteristics").DefaultView)
             ComboBox1.ValueMember = "RWY_ID"
             ComboBox1.DisplayMember = "RWY_ID"
@@ -36,7 +35,7 @@ Public Class RunAnalysis
             ' disables the runway picker.
             RadioButton1.Checked = True
             'The second combo box
-            ComboBox2.DataSource = (DS.Tables("RWY_Characteristics").DefaultView)
+            ComboBox2.DataSource = New DataView(DS.Tables("RWY_Characteristics"))
             ComboBox2.ValueMember = "RWY_ID"
             ComboBox2.DisplayMember = "RWY_ID"
 
@@ -82,6 +81,7 @@ Public Class RunAnalysis
                 If ComboBox1.SelectedItem("CTRL_IncProb") = True Then
                     response = MessageBox.Show("Runway " & ComboBox1.SelectedItem("RWY_ID") & " has already been analyzed. Overwrite existing results?", "Project Analysis", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
                     If response = Windows.Forms.DialogResult.No Then
+                        conn.Close()
                         Exit Sub
                     Else
                         DeleteRecordsNODProb()
@@ -106,6 +106,9 @@ Public Class RunAnalysis
                 If Not rsNOD.EOF Then
                     response = MessageBox.Show("There are results already computed for this project. Overwrite existing results?", "Project Analysis", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
                     If response = Windows.Forms.DialogResult.No Then
+                        rsNOD.Close()
+                        cn.Close()
+                        conn.Close()
                         Exit Sub
                     Else
                         DeleteRecordsNODProb()
@@ -135,6 +138,7 @@ Public Class RunAnalysis
             rs.MoveNext()
         End While
         rs.Close()
+        conn.Close()
 
         lblStatus.Text = "Verifying input data."
         If gbolVerifyInput = False Then
@@ -234,6 +238,8 @@ Public Class RunAnalysis
             If Not rsNOD.EOF Then
                 response = MessageBox.Show("There are results already computed for this project. Overwrite existing results?", "Project Analysis", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
                 If response = Windows.Forms.DialogResult.No Then
+                    rsNOD.Close()
+                    cn.Close()
                     Exit Sub
                 Else
                     DeleteRecordsTotProb()
@@ -280,6 +286,8 @@ Public Class RunAnalysis
             If Not rsNOD.EOF Then
                 response = MessageBox.Show("There are results already computed for this project. Overwrite existing results?", "Project Analysis", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
                 If response = Windows.Forms.DialogResult.No Then
+                    rsNOD.Close()
+                    cn.Close()
                     Exit Sub
                 Else
                     DeleteRecordsTotProbRisk()

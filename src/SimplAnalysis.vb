@@ -30,7 +30,11 @@ Public Class SimplAnalysis
 
     Private Sub cmdSimplifiedAnalysis_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSimplifiedAnalysis.Click
 
-        ' CDbl throws on empty or non-numeric text.
+        ' CDbl throws on empty or non-numeric text, so such a rate is asked for again.
+        If Not IsNumeric(txtLDVO_Prob.Text) Or Not IsNumeric(txtTOVO_Prob.Text) Then
+            MessageBox.Show("Veer-off rates must be numbers.", "Data required", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            Exit Sub
+        End If
         gdblLDVOFixedRate = CDbl(txtLDVO_Prob.Text)
         gdblTOVOFixedRate = CDbl(txtTOVO_Prob.Text)
 

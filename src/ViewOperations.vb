@@ -196,24 +196,25 @@ Public Class ViewOperations
                         rsResults.Fields("ACTUAL_DATE").Value = rsFinalNOD.Fields("DATE&TIME").Value
                         'Check to make sure the right runway designation is being entered (e.g., 12, 07, 12R, 07R). If not, get back to the user and ask to properly format the runway desingation before importing.
 
-                        Dim k As String = Strings.Right(rsFinalNOD.Fields("RUNWAY_DESIGNATION").Value, 1)
+                        Dim k As String = Strings.Right(rsFinalNOD.Fields("RUNWAY_DESIGNATION").Value & "", 1)
                         If IsNumeric(k) = True Then
                             If Len(rsFinalNOD.Fields("RUNWAY_DESIGNATION").Value) < 2 Then
                                 MessageBox.Show("Some runway designations are not in the required format (e.g., 07, 12, 07R, 12R). Please verify the Excel file containing the HOD.", "Database Update", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                                 rsFinalNOD.Close()
                                 cnExcel.Close()
-                                rsResults.Update()
+                                rsResults.CancelUpdate()
                                 pb.Visible = False
-                                ' The import stops at the first bad designation. Rows already
-                                ' written to NOD_Final stay there, because nothing is rolled back.
+                                ' The import stops at the first bad designation, whose row is
+                                ' dropped. Rows already written to NOD_Final stay there, because
+                                ' nothing is rolled back.
                                 GoTo skip
                             End If
                         Else
-                            If Len(rsFinalNOD.Fields("RUNWAY_DESIGNATION").Value) < 3 Then
+                            If Len(rsFinalNOD.Fields("RUNWAY_DESIGNATION").Value & "") < 3 Then
                                 MessageBox.Show("Some runway designations are not in the required format (e.g., 07, 12, 07R, 12R). Please verify the Excel file containing the HOD.", "Database Update", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                                 rsFinalNOD.Close()
                                 cnExcel.Close()
-                                rsResults.Update()
+                                rsResults.CancelUpdate()
                                 pb.Visible = False
                                 GoTo skip
                             End If
@@ -247,6 +248,7 @@ skip:
 
 
         cnProjectDB.Close()
+        cnMainDB.Close()
 
         'Create a connection to the project database
         Dim strConnection As String = GetConnectionStringProjectDatabase()

@@ -91,12 +91,16 @@ Public Class AnalysisTests
         Using form As New RunAnalysis()
             form.Show()
             form.RadioButton2.Checked = True
-            form.cmdIncProb.PerformClick()
             form.RadioButton3.Checked = True
+            ' Each list keeps its own pick.
+            form.ComboBox1.SelectedIndex = 1
+            form.ComboBox2.SelectedIndex = 0
+            form.cmdIncProb.PerformClick()
+            form.ComboBox2.SelectedIndex = 1
             form.cmdRisk.PerformClick()
         End Using
-        Assert.Equal("09", Scalar(gdbproject, "SELECT group_concat(RUNWAY_ID) FROM NOD_Probabilities JOIN NOD_Final USING (NOD_ID)"))
-        Assert.Equal("09", Scalar(gdbproject, "SELECT group_concat(RSA) FROM RSA_Probabilities_Risk"))
+        Assert.Equal("27", Scalar(gdbproject, "SELECT group_concat(RUNWAY_ID) FROM NOD_Probabilities JOIN NOD_Final USING (NOD_ID)"))
+        Assert.Equal("27", Scalar(gdbproject, "SELECT group_concat(RSA) FROM RSA_Probabilities_Risk"))
         Directory.Delete(Path.Combine(Application.StartupPath, "My RSA Projects", gstrprojectfolder), True)
     End Sub
 

@@ -81,15 +81,20 @@ Public Class InputDataTests
             ws.Cells(row(0), 6).Value = "B738"
         Next
         xl.ActiveWorkbook.SaveAs(file)
-        xl.Quit()
         Sql(gdbmainname, "UPDATE RWY_Characteristics SET CTRL_IncProb = 1")
 
-        Using form As New ViewOperations(), answers As New DialogAnswerer(DialogResult.OK) With {.FileName = file}
+        Using form As New ViewOperations(), answers As New DialogAnswerer(DialogResult.Yes) With {.FileName = file}
             form.Show()
             form.cmdImportNOD.PerformClick()
             Assert.Equal("Database Update", answers.Captions.Last())
+            ' The third row's runway is one digit: the import stops there, keeping the rows before it.
+            Assert.Equal("H1|09|A|B738;H2|27|D|B738", Scalar(gdbproject, "SELECT group_concat(USER_ID || '|' || RUNWAY_ID || '|' || BOUND || '|' || AIRCRAFT_TYPE, ';') FROM NOD_Final"))
+            ' A runway cell left empty stops a new import the same way.
+            ws.Cells(4, 3).Value = Nothing
+            xl.ActiveWorkbook.SaveAs(file)
+            form.cmdImportNOD.PerformClick()
         End Using
-        ' The third row's runway is one digit: the import stops there, keeping the rows before it.
+        xl.Quit()
         Assert.Equal("H1|09|A|B738;H2|27|D|B738", Scalar(gdbproject, "SELECT group_concat(USER_ID || '|' || RUNWAY_ID || '|' || BOUND || '|' || AIRCRAFT_TYPE, ';') FROM NOD_Final"))
         Assert.Equal(mTime, Scalar(gdbproject, "SELECT ACTUAL_DATE FROM NOD_Final WHERE USER_ID = 'H1'"))
         Assert.Equal(0L, Scalar(gdbmainname, "SELECT count(*) FROM RWY_Characteristics WHERE CTRL_IncProb"))

@@ -74,9 +74,16 @@ Public Class OutputTests
     Public Sub SimpleAnalysisSavesRateTimesProbabilityPerRunway()
         NewScratch()
         AddAirport(NewSideDrawing(False))
-        gdblLDVOFixedRate = 0.000001195
-        gdblTOVOFixedRate = 0.000000259
-        General.SimpleAnalysis()
+        Using form As New SimplAnalysis(), answers As New DialogAnswerer(DialogResult.OK)
+            form.Show()
+            ' A cleared rate is asked for; the defaults then run.
+            form.txtLDVO_Prob.Text = ""
+            form.cmdSimplifiedAnalysis.PerformClick()
+            Assert.Equal({"Data required"}, answers.Captions)
+            form.cmdResetProb.PerformClick()
+            form.cmdSimplifiedAnalysis.PerformClick()
+        End Using
+        Assert.Equal(0.000001195, gdblLDVOFixedRate)
 
         Dim folder As String = Path.Combine(Application.StartupPath, "My RSA Projects", gstrprojectfolder)
         Dim xl As New Excel.Application

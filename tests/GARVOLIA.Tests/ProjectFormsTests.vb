@@ -12,10 +12,15 @@ Public Class ProjectFormsTests
         Dim folder As String = Path.Combine(Application.StartupPath, "My RSA Projects", name)
         Using form As New NewProject(), answers As New DialogAnswerer(DialogResult.OK)
             form.Show()
-            form.Project_NameTextBox.Text = name
             form.Airport_NameTextBox.Text = "Test Field"
+            ' A name already taken is refused, and nothing is made for it.
+            form.Project_NameTextBox.Text = "First"
             form.cmdCreateProject.PerformClick()
-            Assert.Single(answers.Captions)
+            Assert.Equal({"Database requirement"}, answers.Captions)
+            Assert.False(Directory.Exists(Path.Combine(Application.StartupPath, "My RSA Projects", "First")))
+            form.Project_NameTextBox.Text = name
+            form.cmdCreateProject.PerformClick()
+            Assert.Equal(2, answers.Captions.Count)
         End Using
         Dim id As Object = Scalar(gdbmainname, "SELECT [Project ID] FROM Projects WHERE [Project Name] = ?", name)
         Assert.Equal(2L, id)
@@ -66,6 +71,30 @@ Public Class ProjectFormsTests
     End Sub
 
     <Fact>
+    Public Sub AirportDataRunwayButtonsTakeBlankInputWithoutCrashOrStrayRow()
+        NewScratch(4)
+        Using form As New AirportData(), answers As New DialogAnswerer(DialogResult.Yes)
+            form.Show()
+            ' Delete with no runway shown removes nothing.
+            form.cmdDeleteRWY.PerformClick()
+            ' Add, then Save with a blank ID cancels the new row.
+            form.cmdAddRWY.PerformClick()
+            form.cmdSaveRWY.PerformClick()
+            form.Project_CharacteristicsBindingNavigatorSaveItem.PerformClick()
+            Assert.Equal(0L, Scalar(gdbmainname, "SELECT count(*) FROM RWY_Characteristics"))
+            ' A blank ASDA is refused until typed.
+            form.cmdAddRWY.PerformClick()
+            form.RWY_IDTextBox.Text = "09"
+            form.cmdSaveRWY.PerformClick()
+            Assert.Equal({"Database change", "Database requirement"}, answers.Captions)
+            form.ASDATextBox.Text = "9000"
+            form.cmdSaveRWY.PerformClick()
+            form.Project_CharacteristicsBindingNavigatorSaveItem.PerformClick()
+        End Using
+        Assert.Equal("09|9000.0", Scalar(gdbmainname, "SELECT group_concat(RWY_ID || '|' || LDA) FROM RWY_Characteristics"))
+    End Sub
+
+    <Fact>
     Public Sub AirportDataShowsStoredProjectAndDoneSavesTypedValues()
         NewScratch(3)
         AddAirport()
@@ -111,6 +140,11 @@ Public Class ProjectFormsTests
         Using form As New RSALayout(), answers As New DialogAnswerer(DialogResult.OK) With {.FileName = Path.Combine(drawings, "Side RSA 09-27.xlsx")}
             ' On the runway the list shows when the window opens, 09.
             form.Show()
+            ' A width that is no number is asked for before any drawing is made.
+            form.Side_RSA_right_widthTextBox.Text = "25O"
+            form.cmdNewVO.PerformClick()
+            Assert.Equal({"Data required"}, answers.Captions)
+            form.Side_RSA_right_widthTextBox.Text = "250"
             form.cmdNewVO.PerformClick()
         End Using
         ' The opposite end's row names the drawing; the selected end's row gets it through its binding.
