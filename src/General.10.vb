@@ -104,6 +104,9 @@ Partial Module General
                     MessageBox.Show("No data found in RSA_Probabilities for RWY " & rsPC.Fields("RWY_ID").Value & ".", "Data required", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                     rsPC.Close()
                     rs3.Close()
+                    cnn.Close()
+                    cnn1.Close()
+                    ExcelApp.Quit()
                     Exit Sub
                 End If
                 rs3.Close()
@@ -120,6 +123,9 @@ Partial Module General
                     MessageBox.Show("No data found in RSA_Probabilities for RWY " & strC & ". Please make sure two opposite runway ends have been analyzed prior to generating the output.", "Data required", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                     rsPC.Close()
                     rs3.Close()
+                    cnn.Close()
+                    cnn1.Close()
+                    ExcelApp.Quit()
                     Exit Sub
                 End If
                 rsPC.MoveNext()
@@ -490,10 +496,12 @@ NextRSA:
 
             End While
 
-            ' Excel is shown only if at least one save was attempted. Otherwise the instance stays
-            ' hidden.
+            ' Excel is shown only if at least one save was attempted. Otherwise the instance
+            ' quits.
             If bolSaved = True Then
                 ExcelApp.Visible = True
+            Else
+                ExcelApp.Quit()
             End If
         End If
         ' State 1 is adStateOpen.

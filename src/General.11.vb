@@ -82,6 +82,7 @@ Partial Module General
             ProjectTableAirport.Close()
             db.Close()
             dbmain.Close()
+            MyExcel.Quit()
             Exit Sub
         Else
             ProjectTableAirport.MoveFirst()
@@ -98,6 +99,7 @@ Partial Module General
                     ProjProbR.Close()
                     db.Close()
                     dbmain.Close()
+                    MyExcel.Quit()
                     Exit Sub
                 End If
                 ProjectTableAirport.MoveNext()
@@ -325,12 +327,13 @@ Partial Module General
 
             ProbTable.Open(sqlstring, db)
 
-            ' With no data, nothing is written to Airport_ProbResults and the workbook is closed
-            ' unsaved.
+            ' With no data, nothing is written to Airport_ProbResults, the workbook is closed
+            ' unsaved and Excel quits.
             If ProbTable.EOF Then
                 ProbTable.Close()
                 MessageBox.Show("No data found in RSA_Probabilities.", "Data required", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 ExcelWorkBook.Close(SaveChanges:=False)
+                MyExcel.Quit()
             Else
                 ProbTable.MoveFirst()
                 CountNODTotal = 0 'Total NOD count
@@ -577,6 +580,7 @@ Partial Module General
                         On Error GoTo 0
                     Else
                         MyExcel.ActiveWorkbook.Close(SaveChanges:=False)
+                        MyExcel.Quit()
                         frmProgress.ProgressBar1.Value = 0
                         frmProgress.Visible = False
                         db.Close()

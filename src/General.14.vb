@@ -65,9 +65,10 @@ Partial Module General
                 rsNOD.Open(strSQL, dbproject, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockOptimistic)
                 If rsNOD.EOF Then
                     MessageBox.Show(CStr("NOD table has no tower records for RWY " & rsRWY.Fields("RWY_ID").Value & "."), "Data required", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-                    ' A runway with no NOD records ends the whole run. The later runways, the
-                    ' climate checks and the status update are skipped, so gbolVerifyInput and
-                    ' CTRL_Verify_Inputs keep their old values.
+                    ' A runway with no NOD records fails and ends the whole run. The later
+                    ' runways, the climate checks and the stored CTRL_Verify_Inputs are skipped.
+                    gbolVerifyInput = False
+                    pfrmProgressBar.Visible = False
                     GoTo CloseConnections
                 End If
 
@@ -105,9 +106,9 @@ Partial Module General
                         pblnDataInputError = True
                     End If
 
-                    ' Only the exact codes "A" and "D" pass; any other value is recorded as a
-                    ' Bound fault.
-                    If rsNOD.Fields("BOUND").Value = "A" Or rsNOD.Fields("BOUND").Value = "D" Then
+                    ' Only the exact codes "A" and "D" pass; any other value, or none, is recorded
+                    ' as a Bound fault.
+                    If rsNOD.Fields("BOUND").Value & "" = "A" Or rsNOD.Fields("BOUND").Value & "" = "D" Then
                     Else
                         pintDataInputErrorCount = pintDataInputErrorCount + 1
                         ReDim Preserve pstrDataInputError(2, pintDataInputErrorCount)
@@ -118,7 +119,7 @@ Partial Module General
 
                     ' The accepted category codes are AIR, COM, CAR and GA; anything else is a
                     ' fault.
-                    If rsNOD.Fields("FLIGHT_Category").Value = "AIR" Or rsNOD.Fields("FLIGHT_Category").Value = "COM" Or rsNOD.Fields("FLIGHT_Category").Value = "CAR" Or rsNOD.Fields("FLIGHT_Category").Value = "GA" Then
+                    If rsNOD.Fields("FLIGHT_Category").Value & "" = "AIR" Or rsNOD.Fields("FLIGHT_Category").Value & "" = "COM" Or rsNOD.Fields("FLIGHT_Category").Value & "" = "CAR" Or rsNOD.Fields("FLIGHT_Category").Value & "" = "GA" Then
                     Else
                         pintDataInputErrorCount = pintDataInputErrorCount + 1
                         ReDim Preserve pstrDataInputError(2, pintDataInputErrorCount)
@@ -128,7 +129,7 @@ Partial Module General
                     End If
 
                     ' The accepted type codes are D and I.
-                    If rsNOD.Fields("FLIGHT_Type").Value = "D" Or rsNOD.Fields("FLIGHT_Type").Value = "I" Then
+                    If rsNOD.Fields("FLIGHT_Type").Value & "" = "D" Or rsNOD.Fields("FLIGHT_Type").Value & "" = "I" Then
                     Else
                         pintDataInputErrorCount = pintDataInputErrorCount + 1
                         ReDim Preserve pstrDataInputError(2, pintDataInputErrorCount)
@@ -173,7 +174,7 @@ Partial Module General
             Do While Not rsNOD.EOF
                 ' A runway ID must be 2 or 3 characters long. For example, "09" and "09L" pass,
                 ' while "9" and "09LX" fail.
-                If Len(rsNOD.Fields("RUNWAY_ID").Value) > 3 Or Len(rsNOD.Fields("RUNWAY_ID").Value) < 2 Then
+                If Len(rsNOD.Fields("RUNWAY_ID").Value & "") > 3 Or Len(rsNOD.Fields("RUNWAY_ID").Value & "") < 2 Then
                     pintDataInputErrorCount = pintDataInputErrorCount + 1
                     ReDim Preserve pstrDataInputError(2, pintDataInputErrorCount)
                     pstrDataInputError(1, pintDataInputErrorCount) = rsNOD.Fields("USER_ID").Value
@@ -187,10 +188,12 @@ Partial Module General
 
             strSQL = "SELECT * from [Climate]"
             rsClimate.Open(strSQL, dbproject, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockOptimistic)
-            ' With no climate data, only this message is shown. NOD faults found above are neither
-            ' reported nor stored, and gbolVerifyInput is left unchanged.
+            ' With no climate data, only this message is shown and the verification fails. NOD
+            ' faults found above are neither reported nor stored.
             If rsClimate.EOF Then
                 MessageBox.Show("Project has no climate data.", "Data required", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                gbolVerifyInput = False
+                pfrmProgressBar.Visible = False
             Else
                 rsClimate.MoveFirst()
                 i = 0
@@ -212,11 +215,11 @@ Partial Module General
                 rsClimate.MoveFirst()
                 Do While Not rsClimate.EOF
                     ' Climate faults are keyed by the DateTime value, so when the date itself is
-                    ' bad, the bad value is what the report shows.
+                    ' bad, the bad value is what the report shows, and a missing one shows blank.
                     If Not IsDate(rsClimate.Fields("DateTime").Value) Then
                         pintClimateInputErrorCount = pintClimateInputErrorCount + 1
                         ReDim Preserve pstrClimateInputError(2, pintClimateInputErrorCount)
-                        pstrClimateInputError(1, pintClimateInputErrorCount) = rsClimate.Fields("DateTime").Value
+                        pstrClimateInputError(1, pintClimateInputErrorCount) = rsClimate.Fields("DateTime").Value & ""
                         pstrClimateInputError(2, pintClimateInputErrorCount) = "Date"
                         pblnClimateInputError = True
                     End If
@@ -225,7 +228,7 @@ Partial Module General
                     If Not IsNumeric(rsClimate.Fields("Visibility_km").Value) Then
                         pintClimateInputErrorCount = pintClimateInputErrorCount + 1
                         ReDim Preserve pstrClimateInputError(2, pintClimateInputErrorCount)
-                        pstrClimateInputError(1, pintClimateInputErrorCount) = rsClimate.Fields("DateTime").Value
+                        pstrClimateInputError(1, pintClimateInputErrorCount) = rsClimate.Fields("DateTime").Value & ""
                         pstrClimateInputError(2, pintClimateInputErrorCount) = "Visibility_km"
                         pblnClimateInputError = True
                     End If
@@ -233,7 +236,7 @@ Partial Module General
                     If Not IsNumeric(rsClimate.Fields("Wind Direction_deg").Value) Then
                         pintClimateInputErrorCount = pintClimateInputErrorCount + 1
                         ReDim Preserve pstrClimateInputError(2, pintClimateInputErrorCount)
-                        pstrClimateInputError(1, pintClimateInputErrorCount) = rsClimate.Fields("DateTime").Value
+                        pstrClimateInputError(1, pintClimateInputErrorCount) = rsClimate.Fields("DateTime").Value & ""
                         pstrClimateInputError(2, pintClimateInputErrorCount) = "Wind Direction_deg"
                         pblnClimateInputError = True
                     End If
@@ -241,7 +244,7 @@ Partial Module General
                     If Not IsNumeric(rsClimate.Fields("Wind Speed_kph").Value) Then
                         pintClimateInputErrorCount = pintClimateInputErrorCount + 1
                         ReDim Preserve pstrClimateInputError(2, pintClimateInputErrorCount)
-                        pstrClimateInputError(1, pintClimateInputErrorCount) = rsClimate.Fields("DateTime").Value
+                        pstrClimateInputError(1, pintClimateInputErrorCount) = rsClimate.Fields("DateTime").Value & ""
                         pstrClimateInputError(2, pintClimateInputErrorCount) = "Wind Speed_kph"
                         pblnClimateInputError = True
                     End If
@@ -249,7 +252,7 @@ Partial Module General
                     If Not IsNumeric(rsClimate.Fields("Dry Temp_C").Value) Then
                         pintClimateInputErrorCount = pintClimateInputErrorCount + 1
                         ReDim Preserve pstrClimateInputError(2, pintClimateInputErrorCount)
-                        pstrClimateInputError(1, pintClimateInputErrorCount) = rsClimate.Fields("DateTime").Value
+                        pstrClimateInputError(1, pintClimateInputErrorCount) = rsClimate.Fields("DateTime").Value & ""
                         pstrClimateInputError(2, pintClimateInputErrorCount) = "Dry Temp_C"
                         pblnClimateInputError = True
                     End If
@@ -257,7 +260,7 @@ Partial Module General
                     If Not IsNumeric(rsClimate.Fields("Ceiling_m").Value) Then
                         pintClimateInputErrorCount = pintClimateInputErrorCount + 1
                         ReDim Preserve pstrClimateInputError(2, pintClimateInputErrorCount)
-                        pstrClimateInputError(1, pintClimateInputErrorCount) = rsClimate.Fields("DateTime").Value
+                        pstrClimateInputError(1, pintClimateInputErrorCount) = rsClimate.Fields("DateTime").Value & ""
                         pstrClimateInputError(2, pintClimateInputErrorCount) = "Ceiling_m"
                         pblnClimateInputError = True
                     End If
@@ -268,7 +271,7 @@ Partial Module General
                     Else
                         pintClimateInputErrorCount = pintClimateInputErrorCount + 1
                         ReDim Preserve pstrClimateInputError(2, pintClimateInputErrorCount)
-                        pstrClimateInputError(1, pintClimateInputErrorCount) = rsClimate.Fields("DateTime").Value
+                        pstrClimateInputError(1, pintClimateInputErrorCount) = rsClimate.Fields("DateTime").Value & ""
                         pstrClimateInputError(2, pintClimateInputErrorCount) = "Thunderstorms"
                         pblnClimateInputError = True
                     End If
@@ -277,7 +280,7 @@ Partial Module General
                     Else
                         pintClimateInputErrorCount = pintClimateInputErrorCount + 1
                         ReDim Preserve pstrClimateInputError(2, pintClimateInputErrorCount)
-                        pstrClimateInputError(1, pintClimateInputErrorCount) = rsClimate.Fields("DateTime").Value
+                        pstrClimateInputError(1, pintClimateInputErrorCount) = rsClimate.Fields("DateTime").Value & ""
                         pstrClimateInputError(2, pintClimateInputErrorCount) = "Rain"
                         pblnClimateInputError = True
                     End If
@@ -286,7 +289,7 @@ Partial Module General
                     Else
                         pintClimateInputErrorCount = pintClimateInputErrorCount + 1
                         ReDim Preserve pstrClimateInputError(2, pintClimateInputErrorCount)
-                        pstrClimateInputError(1, pintClimateInputErrorCount) = rsClimate.Fields("DateTime").Value
+                        pstrClimateInputError(1, pintClimateInputErrorCount) = rsClimate.Fields("DateTime").Value & ""
                         pstrClimateInputError(2, pintClimateInputErrorCount) = "Rain Showers"
                         pblnClimateInputError = True
                     End If
@@ -295,7 +298,7 @@ Partial Module General
                     Else
                         pintClimateInputErrorCount = pintClimateInputErrorCount + 1
                         ReDim Preserve pstrClimateInputError(2, pintClimateInputErrorCount)
-                        pstrClimateInputError(1, pintClimateInputErrorCount) = rsClimate.Fields("DateTime").Value
+                        pstrClimateInputError(1, pintClimateInputErrorCount) = rsClimate.Fields("DateTime").Value & ""
                         pstrClimateInputError(2, pintClimateInputErrorCount) = "Freezing Rain"
                         pblnClimateInputError = True
                     End If
@@ -304,7 +307,7 @@ Partial Module General
                     Else
                         pintClimateInputErrorCount = pintClimateInputErrorCount + 1
                         ReDim Preserve pstrClimateInputError(2, pintClimateInputErrorCount)
-                        pstrClimateInputError(1, pintClimateInputErrorCount) = rsClimate.Fields("DateTime").Value
+                        pstrClimateInputError(1, pintClimateInputErrorCount) = rsClimate.Fields("DateTime").Value & ""
                         pstrClimateInputError(2, pintClimateInputErrorCount) = "Freezing Drizzle"
                         pblnClimateInputError = True
                     End If
@@ -313,7 +316,7 @@ Partial Module General
                     Else
                         pintClimateInputErrorCount = pintClimateInputErrorCount + 1
                         ReDim Preserve pstrClimateInputError(2, pintClimateInputErrorCount)
-                        pstrClimateInputError(1, pintClimateInputErrorCount) = rsClimate.Fields("DateTime").Value
+                        pstrClimateInputError(1, pintClimateInputErrorCount) = rsClimate.Fields("DateTime").Value & ""
                         pstrClimateInputError(2, pintClimateInputErrorCount) = "Snow"
                         pblnClimateInputError = True
                     End If
@@ -322,7 +325,7 @@ Partial Module General
                     Else
                         pintClimateInputErrorCount = pintClimateInputErrorCount + 1
                         ReDim Preserve pstrClimateInputError(2, pintClimateInputErrorCount)
-                        pstrClimateInputError(1, pintClimateInputErrorCount) = rsClimate.Fields("DateTime").Value
+                        pstrClimateInputError(1, pintClimateInputErrorCount) = rsClimate.Fields("DateTime").Value & ""
                         pstrClimateInputError(2, pintClimateInputErrorCount) = "Snow Pellets"
                         pblnClimateInputError = True
                     End If
@@ -331,7 +334,7 @@ Partial Module General
                     Else
                         pintClimateInputErrorCount = pintClimateInputErrorCount + 1
                         ReDim Preserve pstrClimateInputError(2, pintClimateInputErrorCount)
-                        pstrClimateInputError(1, pintClimateInputErrorCount) = rsClimate.Fields("DateTime").Value
+                        pstrClimateInputError(1, pintClimateInputErrorCount) = rsClimate.Fields("DateTime").Value & ""
                         pstrClimateInputError(2, pintClimateInputErrorCount) = "Ice Crystals"
                         pblnClimateInputError = True
                     End If
@@ -340,7 +343,7 @@ Partial Module General
                     Else
                         pintClimateInputErrorCount = pintClimateInputErrorCount + 1
                         ReDim Preserve pstrClimateInputError(2, pintClimateInputErrorCount)
-                        pstrClimateInputError(1, pintClimateInputErrorCount) = rsClimate.Fields("DateTime").Value
+                        pstrClimateInputError(1, pintClimateInputErrorCount) = rsClimate.Fields("DateTime").Value & ""
                         pstrClimateInputError(2, pintClimateInputErrorCount) = "Snow Showers"
                         pblnClimateInputError = True
                     End If
@@ -349,7 +352,7 @@ Partial Module General
                     Else
                         pintClimateInputErrorCount = pintClimateInputErrorCount + 1
                         ReDim Preserve pstrClimateInputError(2, pintClimateInputErrorCount)
-                        pstrClimateInputError(1, pintClimateInputErrorCount) = rsClimate.Fields("DateTime").Value
+                        pstrClimateInputError(1, pintClimateInputErrorCount) = rsClimate.Fields("DateTime").Value & ""
                         pstrClimateInputError(2, pintClimateInputErrorCount) = "Ice Pellets"
                         pblnClimateInputError = True
                     End If
@@ -358,7 +361,7 @@ Partial Module General
                     Else
                         pintClimateInputErrorCount = pintClimateInputErrorCount + 1
                         ReDim Preserve pstrClimateInputError(2, pintClimateInputErrorCount)
-                        pstrClimateInputError(1, pintClimateInputErrorCount) = rsClimate.Fields("DateTime").Value
+                        pstrClimateInputError(1, pintClimateInputErrorCount) = rsClimate.Fields("DateTime").Value & ""
                         pstrClimateInputError(2, pintClimateInputErrorCount) = "Ice Pellet Showers"
                         pblnClimateInputError = True
                     End If
@@ -367,7 +370,7 @@ Partial Module General
                     Else
                         pintClimateInputErrorCount = pintClimateInputErrorCount + 1
                         ReDim Preserve pstrClimateInputError(2, pintClimateInputErrorCount)
-                        pstrClimateInputError(1, pintClimateInputErrorCount) = rsClimate.Fields("DateTime").Value
+                        pstrClimateInputError(1, pintClimateInputErrorCount) = rsClimate.Fields("DateTime").Value & ""
                         pstrClimateInputError(2, pintClimateInputErrorCount) = "Fog"
                         pblnClimateInputError = True
                     End If
@@ -376,7 +379,7 @@ Partial Module General
                     Else
                         pintClimateInputErrorCount = pintClimateInputErrorCount + 1
                         ReDim Preserve pstrClimateInputError(2, pintClimateInputErrorCount)
-                        pstrClimateInputError(1, pintClimateInputErrorCount) = rsClimate.Fields("DateTime").Value
+                        pstrClimateInputError(1, pintClimateInputErrorCount) = rsClimate.Fields("DateTime").Value & ""
                         pstrClimateInputError(2, pintClimateInputErrorCount) = "Gusts"
                         pblnClimateInputError = True
                     End If

@@ -125,12 +125,13 @@ Partial Module General
             counterproc = 0
             Do While rs2.EOF = False
                 gstrRSACalcTotProb = rs2.Fields("RWY_ID").Value
-                ' A null or empty drawing name stops the whole run. Only the database connections
-                ' are closed on this path, and the template is not filled.
+                ' A null or empty drawing name stops the whole run. Excel quits, the database
+                ' connections are closed, and the template is not filled.
                 If IsDBNull(rs2.Fields("RSA_file_veeroff").Value) OrElse rs2.Fields("RSA_file_veeroff").Value = Nothing Then
                     MessageBox.Show("Geometric drawing of RSA " & gstrRSACalcTotProb & " for veer-offs was not found. Please verify if a drawing excel file has been created for it.", "Data required", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                     rs2.Close()
                     frmProgBar.Visible = False
+                    xlApp.Quit()
                     GoTo CloseConnections
                 End If
                 strxls(1) = Application.StartupPath & "\My RSA Projects\" & gstrprojectfolder & "\RSA Drawings\" & rs2.Fields("RSA_file_veeroff").Value
@@ -767,8 +768,9 @@ Partial Module General
                     xlApp.Visible = False
                     On Error GoTo 0
                 Else
-                    ' A cancelled dialog closes the workbook unsaved and skips re-showing Excel.
+                    ' A cancelled dialog closes the workbook unsaved and quits Excel.
                     xlApp.ActiveWorkbook.Close(False)
+                    xlApp.Quit()
                     GoTo HideProgress
                 End If
             Else

@@ -424,6 +424,8 @@ ExitMissData:
 
         If rsData.EOF = True Then
             Call MessageBox.Show("NOD table has no tower records.", "Data required", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            rsData.Close()
+            db.Close()
             GoTo ExitDeleteIncidentProb
         End If
 

@@ -20,7 +20,10 @@ Public Class InputDataTests
         AddAirport()
         AddOperation("09", "A", "B738", mTime)
         AddOperation("27", "X", "B738", mTime)
+        ' An empty bound and a climate hour without its date are faults to list too.
+        AddOperation("27", Nothing, "B738", mTime)
         AddWeather(mTime)
+        Sql(gdbproject, "INSERT INTO Climate (Visibility_km) VALUES (10)")
         gbolAllRWYIncProb = True
         Using answers As New DialogAnswerer(DialogResult.No)
             General.Verify_Input()
@@ -28,6 +31,28 @@ Public Class InputDataTests
         End Using
         Assert.False(gbolVerifyInput)
         Assert.Equal(0L, Scalar(gdbmainname, "SELECT count(*) FROM RWY_Characteristics WHERE CTRL_Verify_Inputs"))
+    End Sub
+
+    <Fact>
+    Public Sub VerifyInputFailsForRunwayWithoutOperationsOrProjectWithoutWeather()
+        NewScratch()
+        AddAirport()
+        AddOperation("09", "A", "B738", mTime)
+        AddWeather(mTime)
+        gbolAllRWYIncProb = True
+        Using answers As New DialogAnswerer(DialogResult.OK)
+            ' An earlier verification passed; runway 27 has no operations now.
+            gbolVerifyInput = True
+            General.Verify_Input()
+            Assert.False(gbolVerifyInput)
+            ' Operations for both runways, but no weather.
+            AddOperation("27", "D", "B738", mTime)
+            Sql(gdbproject, "DELETE FROM Climate")
+            gbolVerifyInput = True
+            General.Verify_Input()
+            Assert.False(gbolVerifyInput)
+            Assert.Equal({"Data required", "Data required"}, answers.Captions)
+        End Using
     End Sub
 
     <Fact>
