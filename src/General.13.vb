@@ -465,10 +465,9 @@ Partial Module General
                         End If
 
                         If rsWeather.Fields("Dry Temp_C").Value.ToString() = "" Then GoTo Error1
-                        ' Applies (x - 32) × 5/9 to the stored value, e.g. 50 gives 10. The bands,
-                        ' slush test, corrections and model use this converted value, while the
-                        ' Temperature field stores the raw value.
-                        curTemperature = (5 / 9) * (rsWeather.Fields("Dry Temp_C").Value - 32)
+                        ' The stored value is in degrees Celsius. The bands, slush test,
+                        ' corrections and model use it, and the Temperature field stores it.
+                        curTemperature = rsWeather.Fields("Dry Temp_C").Value
                         rsIncProb.Fields("Temperature").Value = rsWeather.Fields("Dry Temp_C").Value
                         ' Bands are below 5, 5 to under 15, and above 25; 15 to 25 inclusive sets
                         ' no indicator.
@@ -484,7 +483,7 @@ Partial Module General
                         If rsWeather.Fields("Snow").Value = True Or rsWeather.Fields("Snow Showers").Value = True Or rsWeather.Fields("Snow Pellets").Value = True Then
                             intSnow = 1
                             rsIncProb.Fields("Snow").Value = True
-                            ' Slush needs snow and a converted temperature from 0 to 3 inclusive;
+                            ' Slush needs snow and a temperature from 0 to 3 inclusive;
                             ' it raises the surface factor to 2.0.
                             If curTemperature <= 3 And curTemperature >= 0 Then
                                 intSlush = 1
@@ -613,6 +612,14 @@ Partial Module General
                             ' distance, while the RDR field already holds the aircraft distance.
                             strSQL = "SELECT * FROM [RWY_Characteristics] WHERE [Project ID] = " & gnumprojectID & " AND [RWY_ID] = " & """" & Replace(rsTower.Fields("RUNWAY_ID").Value & "", """", """""") & """"
                             rsCalc.Open(strSQL, dbZENVIREL, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+                            ' A runway the project does not define has no declared distance, so
+                            ' the record only gets a comment.
+                            If rsCalc.EOF Then
+                                rsCalc.Close()
+                                rsTower.Fields("Comment").Value = "Missing RWY characteristics."
+                                rsIncProb.CancelUpdate()
+                                GoTo Skip
+                            End If
                             rsCalc.MoveFirst()
 
                             If rsTower.Fields("BOUND").Value = "A" Then
@@ -921,6 +928,8 @@ Partial Module General
                     GoTo Skip
 
 ErrorNoData:        'must be here to not fill out lookup characteristics
+                    ' Ends a trapped error, so that the next operation's error is trapped too.
+                    On Error GoTo -1
                     ' Sets the flag and comment on the tower row; they are saved when the flow
                     ' falls into Skip.
                     rsTower.Fields("CTRL_Aircraft").Value = True

@@ -468,11 +468,9 @@ Partial Module General
                     GoTo L0
                 End If
 
-                ' Temperature comes from the Fahrenheit-to-Celsius formula applied to the Dry
-                ' Temp_C reading: a reading of 41 gives 5. The field below stores the unconverted
-                ' reading, while the bands, slush test, density factor and model use the converted
-                ' value.
-                Temperature = 5 / 9 * (rstSearch.Fields("Dry Temp_C").Value - 32)
+                ' Temperature is the Dry Temp_C reading in degrees Celsius. It drives the bands,
+                ' slush test, density factor and model, and is stored below.
+                Temperature = rstSearch.Fields("Dry Temp_C").Value
                 rstNEW.Fields("Temperature").Value = rstSearch.Fields("Dry Temp_C").Value
 
                 If Temperature < 5 Then
@@ -487,7 +485,7 @@ Partial Module General
                             rstSearch.Fields("Snow Pellets").Value = True Then
                     Snow = 1
                     rstNEW.Fields("Snow").Value = True
-                    ' Slush requires snow and a converted temperature from 0 to 3 inclusive.
+                    ' Slush requires snow and a temperature from 0 to 3 inclusive.
                     If (Temperature <= 3) And (Temperature >= 0) Then
                         Slush = 1
                         rstNEW.Fields("Slush").Value = True
@@ -608,6 +606,14 @@ Partial Module General
                             " AND [RWY_ID] = " & Chr(34) & Replace(rstNOD.Fields("RUNWAY_ID").Value.ToString, Chr(34), Chr(34) & Chr(34)) & Chr(34)
 
                     rstRwy.Open(strSQL, datConnection1, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+                    ' A runway the project does not define has no declared distance, so the record
+                    ' only gets a comment.
+                    If rstRwy.EOF Then
+                        rstRwy.Close()
+                        rstNOD.Fields("Comment").Value = "Missing RWY characteristics."
+                        rstNEW.CancelUpdate()
+                        GoTo End_Inc_normal
+                    End If
                     rstRwy.MoveFirst()
 
                     ' Arrivals are compared with LDA and every other bound with ASDA. Crit_Factor
@@ -754,7 +760,9 @@ L0:         rstNOD.Fields("CTRL_Climate").Value = True
 
             GoTo End_Inc_normal
 
-L2:         rstNOD.Fields("CTRL_Aircraft").Value = True
+L2:         ' Ends a trapped error, so that the next record's error is trapped too.
+            On Error GoTo -1
+            rstNOD.Fields("CTRL_Aircraft").Value = True
             rstNOD.Fields("Comment").Value = "Missing partial aircraft data."
             gnumbMissingNOD = gnumbMissingNOD + 1
 

@@ -323,6 +323,7 @@ Partial Module General
                         Else
                             If rst_CLIMATE.Fields("Rain").Value = True Or rst_CLIMATE.Fields("Rain Showers").Value = True Then
                                 rst_MidNOD.Fields("Wet").Value = True
+                                RAIN = 1
                             End If
                         End If
                         ' The error trap ends here, so the airport fields below are read without
@@ -356,6 +357,12 @@ Partial Module General
                     ' per-record recordsets.
                     GoTo L1
 L0:
+                    ' Ends the trapped error, drops the half-filled row and flags the record for a
+                    ' rerun.
+                    On Error GoTo -1
+                    rst_MidNOD.CancelUpdate()
+                    rst_NOD.Fields("CTRL_Climate").Value = True
+                    rst_NOD.Fields("CTRL_Aircraft").Value = True
                     rst_NOD.Fields("Comment").Value = "Missing partial Aircraft/Climate data."
 L1:
                     rst_NOD.Update()

@@ -445,10 +445,9 @@ Partial Module General
                 If rstClimate.Fields("Dry Temp_C").Value.ToString = "" Then
                     GoTo clearrecordset
                 End If
-                ' The field value passes through (x − 32) × 5 / 9 before use, so 50 gives 10. This
-                ' converted value, not the stored raw Temperature, drives the temperature bands,
-                ' the slush test and dblsigma.
-                dblConTemp = 5 / 9 * (rstClimate.Fields("Dry Temp_C").Value - 32)
+                ' The field value is in degrees Celsius. It drives the temperature bands, the slush
+                ' test and dblsigma, and is stored as Temperature.
+                dblConTemp = rstClimate.Fields("Dry Temp_C").Value
                 rstNODP.Fields("Temperature").Value = rstClimate.Fields("Dry Temp_C").Value
                 If dblConTemp < 5 Then
                     int_TempLFlag = 1
@@ -460,7 +459,7 @@ Partial Module General
                 If rstClimate.Fields("Snow").Value = True Or rstClimate.Fields("Snow Showers").Value = True Or rstClimate.Fields("Snow Pellets").Value = True Then
                     int_SnowFlag = 1
                     rstNODP.Fields("Snow").Value = True
-                    ' Slush needs snow and a converted temperature from 0 to 3 inclusive. It also
+                    ' Slush needs snow and a temperature from 0 to 3 inclusive. It also
                     ' brings the largest surface factor, 2.
                     If dblConTemp <= 3 And dblConTemp >= 0 Then
                         int_SlushFlag = 1
@@ -590,6 +589,14 @@ Partial Module General
                     ' only the first match. Quotes in the runway ID are doubled for the literal.
                     strMsg = "SELECT * FROM [RWY_Characteristics] WHERE [Project ID] = " & gnumprojectID & " AND [RWY_ID] = """ & Replace(rstNODF.Fields("RUNWAY_ID").Value & "", """", """""") & """"
                     rstRWY.Open(strMsg, TOMAC, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+                    ' A runway the project does not define has no declared distance, so the record
+                    ' only gets a comment.
+                    If rstRWY.EOF Then
+                        rstRWY.Close()
+                        rstNODF.Fields("Comment").Value = "Missing RWY characteristics."
+                        rstNODP.CancelUpdate()
+                        GoTo updaterecord
+                    End If
                     rstRWY.MoveFirst()
                     ' Arrivals are measured against LDA, and all other movements against ASDA.
                     If rstNODF.Fields("BOUND").Value = "A" Then
@@ -884,6 +891,8 @@ clearrecordset:
 ' Reached from a missing distance and from errors trapped while reading the aircraft fields.
 ' Setting CTRL_Aircraft makes a rerun process the record again.
 skiprdr:
+            ' Ends a trapped error, so that the next record's error is trapped too.
+            On Error GoTo -1
             rstNODF.Fields("CTRL_Aircraft").Value = True
             rstNODF.Fields("Comment").Value = "Missing partial aircraft data."
             gnumbMissingNOD = gnumbMissingNOD + 1

@@ -62,19 +62,44 @@ Public Class InputDataTests
         Dim ok As Integer = AddOperation("09", "A", "B738", mTime)
         Dim noType As Integer = AddOperation("09", "A", "ZZZZ", mTime)
         Dim noWeather As Integer = AddOperation("09", "D", "B738", mTime.AddDays(1))
+        ' Snow at 2 degrees C lies on the runway as slush.
+        Dim snowy As Integer = AddOperation("09", "D", "B738", mTime.AddDays(2))
         AddWeather(mTime)
+        Sql(gdbproject, "INSERT INTO Climate ([DateTime], Visibility_km, [Wind Direction_deg], [Wind Speed_kph], [Dry Temp_C], [Wet Temp_C], Ceiling_m, Snow) VALUES (?, 10, 90, 10, 2, 1, '3000', 1)", mTime.AddDays(2))
         gbolAllRWYIncProb = False
         gstrRWYCalcIncProb = "09"
         gbolRerun = False
         General.IncProbNew2_VO()
 
-        Assert.Equal(1L, Scalar(gdbproject, "SELECT count(*) FROM NOD_Probabilities"))
+        Assert.Equal(2L, Scalar(gdbproject, "SELECT count(*) FROM NOD_Probabilities"))
+        Assert.True(CBool(Scalar(gdbproject, "SELECT Slush FROM NOD_Probabilities WHERE NOD_ID = ?", snowy)))
         Assert.Equal(1.195E-6, CDbl(Scalar(gdbproject, "SELECT P_LDVO FROM NOD_Probabilities WHERE NOD_ID = ?", ok)), 9)
         Assert.Equal("0|1", Scalar(gdbproject, "SELECT CTRL_Climate || '|' || CTRL_Aircraft FROM NOD_Final WHERE NOD_ID = ?", noType))
         Assert.Equal("1|0", Scalar(gdbproject, "SELECT CTRL_Climate || '|' || CTRL_Aircraft FROM NOD_Final WHERE NOD_ID = ?", noWeather))
         Assert.True(gbolMissingData)
         Assert.Equal(2, gnumbMissingNOD)
         Assert.Equal(1L, Scalar(gdbmainname, "SELECT count(*) FROM RWY_Characteristics WHERE CTRL_IncProb"))
+    End Sub
+
+    <Fact>
+    Public Sub IncProbNew2VOGoesOnPastOperationsItCannotCompute()
+        NewScratch()
+        AddAirport()
+        ' An aircraft without its weight, twice, and a runway the project does not define.
+        Sql(gdbmainname, "INSERT INTO Aircraft (ICAO_Code, Type_code, Landing_Dist, Take_Off_Dist) VALUES ('NOMT', 'L2J', 5000, 7000)")
+        Dim noWeight As Integer = AddOperation("09", "A", "NOMT", mTime)
+        AddOperation("27", "D", "NOMT", mTime)
+        Dim otherRunway As Integer = AddOperation("18", "A", "B738", mTime)
+        Dim ok As Integer = AddOperation("27", "A", "B738", mTime)
+        AddWeather(mTime)
+        gbolAllRWYIncProb = True
+        gbolRerun = False
+        General.IncProbNew2_VO()
+
+        Assert.Equal(CLng(ok), Scalar(gdbproject, "SELECT group_concat(NOD_ID) FROM NOD_Probabilities"))
+        Assert.Equal(2L, Scalar(gdbproject, "SELECT count(*) FROM NOD_Final WHERE CTRL_Aircraft"))
+        Assert.Equal("Missing partial aircraft data.", Scalar(gdbproject, "SELECT Comment FROM NOD_Final WHERE NOD_ID = ?", noWeight))
+        Assert.NotEqual("", Scalar(gdbproject, "SELECT ifnull(Comment, '') FROM NOD_Final WHERE NOD_ID = ?", otherRunway))
     End Sub
 
     <Fact>
