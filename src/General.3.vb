@@ -104,7 +104,7 @@ Partial Module General
 
         tempADOR2.Open(strSQL, dbmain)
 
-        tempADOR2.MoveFirst()
+        If Not tempADOR2.EOF Then tempADOR2.MoveFirst()
 
         If tempADOR2.EOF Then
             MessageBox.Show("Selected RSA has not been defined.", "Data required", MessageBoxButtons.OK, MessageBoxIcon.Warning)
@@ -120,7 +120,7 @@ Partial Module General
             ' every stored row. After the loop it holds the last runway.
             gstrRSACalcTotProb = tempADOR2.Fields("RWY_ID").Value
 
-            If tempADOR2.Fields("RSA_file_overrun").Value = Nothing Then
+            If IsDBNull(tempADOR2.Fields("RSA_file_overrun").Value) OrElse tempADOR2.Fields("RSA_file_overrun").Value = Nothing Then
 
                 ' A missing drawing stops the whole run. Rows already written for earlier runways
                 ' stay, and no runway is marked as done.
@@ -135,7 +135,7 @@ Partial Module General
                 RSAdrawings(2) = Application.StartupPath & "\My RSA Projects\" & gstrprojectfolder & "\RSA Drawings\" & tempADOR2.Fields("RSA_file_overrun").Value
             End If
 
-            If tempADOR2.Fields("RSA_file_undershoot").Value = Nothing Then
+            If IsDBNull(tempADOR2.Fields("RSA_file_undershoot").Value) OrElse tempADOR2.Fields("RSA_file_undershoot").Value = Nothing Then
 
                 MessageBox.Show("Geometric drawing of RSA " & gstrRSACalcTotProb & " for undershoots was not found. Please verify if a drawing excel file has been created for it.", "Data required", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 tempADOR2.Close()
@@ -251,7 +251,7 @@ Partial Module General
                                         w_LDOR = w_LDOR + dblLatDist
                                         w = w + dblLatDist * LDOR_UAALL
                                         w_UAAL = w_UAAL + dblLatDist * LDOR_UAALL
-                                    Case 3
+                                    Case "3"
                                         w_LDOR = w_LDOR + dblLatDist
                                         w = w + dblLatDist * 1
                                         w_UAAL = w_UAAL + dblLatDist * 1 * Prob_azteca_RSA
@@ -400,7 +400,7 @@ Partial Module General
                                         ' WTOGIP, so they can be weighted per aircraft later.
                                         w_tem_aux_final(i) = w_tem_aux_final(i) + dblLatDist
                                         WTOGIP = WTOGIP + dblLatDist
-                                    Case 3
+                                    Case "3"
                                         w_LDOR = w_LDOR + dblLatDist
                                         w = w + dblLatDist * 1
                                         w_UAAL = w_UAAL + dblLatDist * 1 * Prob_azteca_RSA
@@ -646,12 +646,12 @@ isNothingCMB3:
 
         acm = CreateObject("ADODB.Recordset")
 
-        ' The runways marked as done are chosen by the incident-probability flags, not by the RSA
-        ' selection used above.
-        If gbolAllRWYIncProb Then
+        ' The runways marked as done are the RSA selection used above; for one runway the global
+        ' still holds it.
+        If gbolAllRSATotProb Then
             strSQL = "SELECT * FROM [RWY_Characteristics] WHERE [Project ID] = " & gnumprojectID
         Else
-            strSQL = "SELECT * FROM [RWY_Characteristics] WHERE [Project ID] = " & gnumprojectID & " AND [RWY_ID] = " & Chr(34) & Replace(gstrRWYCalcIncProb, Chr(34), Chr(34) & Chr(34)) & Chr(34)
+            strSQL = "SELECT * FROM [RWY_Characteristics] WHERE [Project ID] = " & gnumprojectID & " AND [RWY_ID] = " & Chr(34) & Replace(gstrRSACalcTotProb, Chr(34), Chr(34) & Chr(34)) & Chr(34)
         End If
 
         ' Opened with a dynamic cursor and optimistic locking so the flag can be updated in place.
@@ -667,9 +667,10 @@ isNothingCMB3:
         acm.Close()
 
 1000:
-        ' Early stops also jump here, so both connections get closed.
+        ' Early stops also jump here, so both connections get closed and Excel quits.
         dbproject.Close()
         dbmain.Close()
+        objExcel.Quit()
 
     End Sub
 

@@ -68,7 +68,7 @@ Partial Module General
             strSQL = "SELECT * FROM [RWY_Characteristics] WHERE [Project ID] = " & gnumprojectID & " AND [RWY_ID] = """ & Replace(gstrRSACalcTotProb, """", """""") & """"
         End If
         recRWYCharact.Open(strSQL, dbProj)
-        recRWYCharact.MoveFirst()
+        If Not recRWYCharact.EOF Then recRWYCharact.MoveFirst()
         If recRWYCharact.EOF Then
             MessageBox.Show("Selected RSA has not been defined.", "Data required", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             recRWYCharact.Close()
@@ -81,7 +81,7 @@ Partial Module General
             gstrRSACalcTotProb = recRWYCharact.Fields("RWY_ID").Value
             ' A missing drawing stops the whole run. Rows already appended for earlier runways
             ' stay, and no runway is flagged.
-            If recRWYCharact.Fields("RSA_file_overrun").Value = Nothing Then
+            If IsDBNull(recRWYCharact.Fields("RSA_file_overrun").Value) OrElse recRWYCharact.Fields("RSA_file_overrun").Value = Nothing Then
                 MessageBox.Show("Geometric drawing of RSA " & gstrRSACalcTotProb & " for overruns was not found. Please verify if a drawing excel file has been created for it.", "Data required", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 recRWYCharact.Close()
                 pp.Visible = False
@@ -91,7 +91,7 @@ Partial Module General
             ' drawing. The array index equals intArmCalcstep, and slot 0 is unused.
             arrProbFileLocation(1) = Application.StartupPath & "\My RSA Projects\" & gstrprojectfolder & "\RSA Drawings\" & recRWYCharact.Fields("RSA_file_overrun").Value
             arrProbFileLocation(2) = Application.StartupPath & "\My RSA Projects\" & gstrprojectfolder & "\RSA Drawings\" & recRWYCharact.Fields("RSA_file_overrun").Value
-            If recRWYCharact.Fields("RSA_file_undershoot").Value = Nothing Then
+            If IsDBNull(recRWYCharact.Fields("RSA_file_undershoot").Value) OrElse recRWYCharact.Fields("RSA_file_undershoot").Value = Nothing Then
                 MessageBox.Show("Geometric drawing of RSA " & gstrRSACalcTotProb & " for undershoots was not found. Please verify if a drawing excel file has been created for it.", "Data required", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 recRWYCharact.Close()
                 pp.Visible = False
@@ -175,6 +175,8 @@ Partial Module General
                 Dim KRange As Excel.Range
 
                 KRange = xlWkSht_FLAP.Range("A10")
+                ' The average is taken over this drawing alone.
+                sngAvgEventLength = 0
                 'fills up strchar1 array with all probabilities ...
                 For intLateDev = 1 To intwidth_ld Step 1
                     For intrun = 1 To intlength_rw Step 1
@@ -225,9 +227,9 @@ Partial Module General
                                     recAircraft.Open(strSQL, dbProj)
                                     If recAircraft.EOF Then
                                         ' An aircraft type found under neither ICAO nor IATA code
-                                        ' ends this pass for the runway, so later movements get no
-                                        ' row.
-                                        GoTo CloseNODProb1
+                                        ' gets no row; the pass goes on with the next movement.
+                                        recAircraft.Close()
+                                        GoTo NextNODProb1
                                     End If
                                 End If
                                 ' This guard avoids 1/0 and Log(0) when the drawing has no 'e'
@@ -338,6 +340,7 @@ Partial Module General
                             recRSAprobRisk.Fields("RSA_Prob").Value = 1 - dblProbRSA(intArmCalcstep)
                             recRSAprobRisk.Fields("Total_Prob").Value = recNODProb.Fields("P_LDOR").Value * (1 - dblProbRSA(intArmCalcstep))
                             recRSAprobRisk.Update()
+NextNODProb1:
                             recNODProb.MoveNext()
                         Loop
 CloseNODProb1:
@@ -358,7 +361,8 @@ CloseNODProb1:
                                     strSQL = "SELECT [MTOW],[Wingspan] FROM [Aircraft] WHERE [IATA_Code] = """ & Replace(recNODProb.Fields("AIRCRAFT_TYPE").Value & "", """", """""") & """"
                                     recAircraft.Open(strSQL, dbProj)
                                     If recAircraft.EOF Then
-                                        GoTo CloseNODProb2
+                                        recAircraft.Close()
+                                        GoTo NextNODProb2
                                     End If
                                 End If
                                 If sngAvgEventLength = 0 Then
@@ -433,6 +437,7 @@ CloseNODProb1:
                             recRSAprobRisk.Fields("RSA_Prob").Value = 1 - dblProbRSA(intArmCalcstep)
                             recRSAprobRisk.Fields("Total_Prob").Value = recNODProb.Fields("P_TOOR").Value * (1 - dblProbRSA(intArmCalcstep))
                             recRSAprobRisk.Update()
+NextNODProb2:
                             recNODProb.MoveNext()
                         Loop
 CloseNODProb2:
@@ -445,13 +450,10 @@ CloseNODProb2:
                         recNODProb.Open(strSQL, dbproject) 'NOD Probabilities by NODs on parallel runway
                         If Not recNODProb.EOF Then recNODProb.MoveFirst()
                         Do Until recNODProb.EOF
-                            ' This is always False, so pass 3 does no aircraft lookup. dblACW does
-                            ' not matter here because only column 1 is used. intAircraftgroup,
-                            ' though, keeps the value from the last movement scored in an earlier
-                            ' pass, and it picks the grid layer for every undershoot movement. If
-                            ' no movement set it yet it is 0, and layer 0 is never filled, so
-                            ' every cell reads as empty.
-                            If intArmCalcstep <> 3 Then
+                            ' Pass 3 looks the aircraft up too: intAircraftgroup picks the grid
+                            ' layer for each undershoot movement. dblACW does not matter here
+                            ' because only column 1 is used.
+                            If intArmCalcstep = 3 Then
                                 strSQL = "SELECT [MTOW],[Wingspan] FROM [Aircraft] WHERE [ICAO_Code] = """ & Replace(recNODProb.Fields("AIRCRAFT_TYPE").Value & "", """", """""") & """"
                                 recAircraft.Open(strSQL, dbProj)
                                 If recAircraft.EOF Then
@@ -459,7 +461,8 @@ CloseNODProb2:
                                     strSQL = "SELECT [MTOW],[Wingspan] FROM [Aircraft] WHERE [IATA_Code] = """ & Replace(recNODProb.Fields("AIRCRAFT_TYPE").Value & "", """", """""") & """"
                                     recAircraft.Open(strSQL, dbProj)
                                     If recAircraft.EOF Then
-                                        GoTo CloseNODProb3
+                                        recAircraft.Close()
+                                        GoTo NextNODProb3
                                     End If
                                 End If
                                 If sngAvgEventLength = 0 Then
@@ -533,6 +536,7 @@ CloseNODProb2:
                             recRSAprobRisk.Fields("RSA_Prob").Value = 1 - dblProbRSA(intArmCalcstep)
                             recRSAprobRisk.Fields("Total_Prob").Value = recNODProb.Fields("P_LDUS").Value * (1 - dblProbRSA(intArmCalcstep))
                             recRSAprobRisk.Update()
+NextNODProb3:
                             recNODProb.MoveNext()
                         Loop
 CloseNODProb3:
@@ -549,12 +553,12 @@ CloseNODProb3:
         Loop
         Dim recRWYCharactNODs As ADODB.Recordset
         recRWYCharactNODs = CreateObject("ADODB.Recordset")
-        ' The runways flagged here follow gbolAllRWYIncProb and gstrRWYCalcIncProb, not the
-        ' selection computed above.
-        If gbolAllRWYIncProb = True Then
+        ' The runways flagged here are the selection computed above; for one runway the global
+        ' still holds it.
+        If gbolAllRSATotProb = True Then
             strSQL = "SELECT * FROM [RWY_Characteristics] WHERE [Project ID] = " & gnumprojectID
         Else
-            strSQL = "SELECT * FROM [RWY_Characteristics] WHERE [Project ID] = " & gnumprojectID & " AND [RWY_ID] = """ & Replace(gstrRWYCalcIncProb, """", """""") & """"
+            strSQL = "SELECT * FROM [RWY_Characteristics] WHERE [Project ID] = " & gnumprojectID & " AND [RWY_ID] = """ & Replace(gstrRSACalcTotProb, """", """""") & """"
         End If
         ' A dynamic, optimistic cursor lets each Update write the flag back.
         recRWYCharactNODs.Open(strSQL, dbProj, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
@@ -570,6 +574,7 @@ CloseNODProb3:
 CloseConnections:
         dbproject.Close()
         dbProj.Close()
+        xlapp.Quit()
 
     End Sub
 

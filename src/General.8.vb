@@ -72,7 +72,7 @@ Partial Module General
         End If
 
 
-        rsProb.MoveFirst()
+        If Not rsProb.EOF Then rsProb.MoveFirst()
 
 
         If rsProb.EOF = True Then
@@ -96,7 +96,7 @@ Partial Module General
                 ' below, and the file names, follow this runway rather than the user's selection.
                 GlobalVariables.gstrRSACalcTotProb = rsProb.Fields("RWY_ID").Value
 
-                If rsProb.Fields("RSA_file_overrun").Value = Nothing Then
+                If IsDBNull(rsProb.Fields("RSA_file_overrun").Value) OrElse rsProb.Fields("RSA_file_overrun").Value = Nothing Then
 
                     MessageBox.Show("Geometric drawing of RSA " & GlobalVariables.gstrRSACalcTotProb & " for overruns was not found. Please verify if a drawing excel file has been created for it.", "Data required", MessageBoxButtons.OK, MessageBoxIcon.Warning)
 
@@ -117,7 +117,7 @@ Partial Module General
 
                 End If
 
-                If rsProb.Fields("RSA_file_undershoot").Value = Nothing Then
+                If IsDBNull(rsProb.Fields("RSA_file_undershoot").Value) OrElse rsProb.Fields("RSA_file_undershoot").Value = Nothing Then
 
                     MessageBox.Show("Geometric drawing of RSA " & GlobalVariables.gstrRSACalcTotProb & " for undershoots was not found. Please verify if a drawing excel file has been created for it.", "Data required", MessageBoxButtons.OK, MessageBoxIcon.Warning)
 
@@ -299,7 +299,7 @@ Partial Module General
                                             x(imyrow, 2) = x(imyrow, 2) + RSA * mfactor
                                             x(imyrow, 3) = x(imyrow, 3) + RSA * mfactor
 
-                                        Case 3 '"3"
+                                        Case "3"
                                             x(imyrow, 1) = x(imyrow, 1) + RSA
                                             x(imyrow, 2) = x(imyrow, 2) + RSA * 1
                                             x(imyrow, 3) = x(imyrow, 3) + RSA * 1 * factorN
@@ -580,7 +580,7 @@ Partial Module General
 
                                             End If
 
-                                        Case 3 '"3"
+                                        Case "3"
                                             x(imyrow, 1) = x(imyrow, 1) + RSA
                                             x(imyrow, 2) = x(imyrow, 2) + RSA * 1
                                             x(imyrow, 3) = x(imyrow, 3) + RSA * 1 * factorN
@@ -675,7 +675,7 @@ Partial Module General
 
                                                     If rs1.EOF = True Then
                                                         rs1.Close()
-                                                        GoTo A1
+                                                        GoTo NextA1
                                                     End If
 
                                                 End If
@@ -690,7 +690,7 @@ Partial Module General
                                                     ' logarithms. The MTOW comes from the matched
                                                     ' Aircraft row, so mfactor differs from one aircraft
                                                     ' type to another.
-                                                    mfactor = 0.46382189239332094 * (1 / (2 * parrat * 0.304)) * (3.0057 - 6.8326 * Math.Log(rs1.Fields("MTOW").Value * 0.4535924) / Math.Log(10) + 31.1482 * Math.Log(parrat * 0.3048) / Math.Log(10)) ^ 2
+                                                    mfactor = 0.46382189239332094 * (1 / (2 * parrat * 0.3048)) * (3.0057 - 6.8326 * Math.Log(rs1.Fields("MTOW").Value * 0.4535924) / Math.Log(10) + 31.1482 * Math.Log(parrat * 0.3048) / Math.Log(10)) ^ 2
                                                 End If
 
                                                 rs1.Close()
@@ -736,6 +736,7 @@ Partial Module General
                                             rsResults.Fields("RSA_Prob").Value = 1 - totprobsq(i)
                                             rsResults.Fields("Total_Prob").Value = rec.Fields("P_LDOR").Value * (1 - totprobsq(i))
                                             rsResults.Update()
+NextA1:
                                             rec.MoveNext()
 
                                         Loop
@@ -773,7 +774,7 @@ A1:
 
                                                     If rs1.EOF = True Then
                                                         rs1.Close()
-                                                        GoTo A3
+                                                        GoTo NextA3
                                                     End If
 
                                                 End If
@@ -783,7 +784,7 @@ A1:
                                                     mfactor = 1
                                                 Else
 
-                                                    mfactor = 0.46382189239332094 * (1 / (2 * parrat * 0.304)) * (3.0057 - 6.8326 * Math.Log(rs1.Fields("MTOW").Value * 0.4535924) / Math.Log(10) + 31.1482 * Math.Log(parrat * 0.3048) / Math.Log(10)) ^ 2
+                                                    mfactor = 0.46382189239332094 * (1 / (2 * parrat * 0.3048)) * (3.0057 - 6.8326 * Math.Log(rs1.Fields("MTOW").Value * 0.4535924) / Math.Log(10) + 31.1482 * Math.Log(parrat * 0.3048) / Math.Log(10)) ^ 2
 
                                                 End If
 
@@ -819,6 +820,7 @@ A1:
                                             rsResults.Fields("RSA_Prob").Value = 1 - totprobsq(i)
                                             rsResults.Fields("Total_Prob").Value = rec.Fields("P_TOOR").Value * (1 - totprobsq(i))
                                             rsResults.Update()
+NextA3:
                                             rec.MoveNext()
 
                                         Loop
@@ -855,7 +857,7 @@ A3:
 
                                                     If rs1.EOF = True Then
                                                         rs1.Close()
-                                                        GoTo A5
+                                                        GoTo NextA5
                                                     End If
 
                                                 End If
@@ -863,7 +865,7 @@ A3:
                                                 If parrat = 0 Then
                                                     mfactor = 1
                                                 Else
-                                                    mfactor = 0.46382189239332094 * (1 / (2 * parrat * 0.304)) * (3.0057 - 6.8326 * Math.Log(rs1.Fields("MTOW").Value * 0.4535924) / Math.Log(10) + 31.1482 * Math.Log(parrat * 0.3048) / Math.Log(10)) ^ 2
+                                                    mfactor = 0.46382189239332094 * (1 / (2 * parrat * 0.3048)) * (3.0057 - 6.8326 * Math.Log(rs1.Fields("MTOW").Value * 0.4535924) / Math.Log(10) + 31.1482 * Math.Log(parrat * 0.3048) / Math.Log(10)) ^ 2
 
                                                 End If
 
@@ -904,6 +906,7 @@ A3:
                                             rsResults.Fields("RSA_Prob").Value = 1 - totprobsq(i)
                                             rsResults.Fields("Total_Prob").Value = rec.Fields("P_LDUS").Value * (1 - totprobsq(i))
                                             rsResults.Update()
+NextA5:
                                             rec.MoveNext()
 
                                         Loop
@@ -924,9 +927,6 @@ A5:
                     PrgBar.ProgressBar1.Value = fltProgVal
 
                 Next i
-
-                'close Excel
-                XL1.Quit()
 
                 For i = 4 To 5
 
@@ -1077,7 +1077,7 @@ A4:
             rs = CreateObject("ADODB.Recordset")
 
             'Set status of RSA calculation for thw specific runway ID
-            If GlobalVariables.gbolAllRWYIncProb = True Then
+            If GlobalVariables.gbolAllRSATotProb = True Then
 
                 ' Every runway matched by this query gets CTRL_TotProb set, whether or not it
                 ' produced any results rows.
@@ -1085,7 +1085,7 @@ A4:
 
             Else
 
-                rs.Open("SELECT * FROM [RWY_Characteristics] WHERE [Project ID] = " & GlobalVariables.gnumprojectID & " AND [RWY_ID] = " & QuoteSqlText(GlobalVariables.gstrRWYCalcIncProb), gdblogin1, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+                rs.Open("SELECT * FROM [RWY_Characteristics] WHERE [Project ID] = " & GlobalVariables.gnumprojectID & " AND [RWY_ID] = " & QuoteSqlText(GlobalVariables.gstrRSACalcTotProb), gdblogin1, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
 
             End If
 
@@ -1106,9 +1106,12 @@ A4:
 
 End1:
 
-        ' Both connections are closed on the normal exit and after a missing drawing.
+        ' Both connections are closed and Excel quits on the normal exit and after a missing
+        ' drawing.
         gogRead2.Close()
         gdblogin1.Close()
+        'close Excel
+        XL1.Quit()
 
     End Sub
 

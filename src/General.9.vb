@@ -160,9 +160,9 @@ Partial Module General
             SQLstring = "SELECT * FROM [RWY_Characteristics] WHERE [Project ID] = " & gnumprojectID & " AND [RWY_ID] = """ & Replace(gstrRSACalcTotProb, """", """""") & """"
         End If
         WyRSAProb_Recordset.Open(SQLstring, TotProbConnection)
-        WyRSAProb_Recordset.MoveFirst()
-        ' With no runway rows, Part2 only closes the connections, so no CTRL_TotProbRisk flag is
-        ' set.
+        If Not WyRSAProb_Recordset.EOF Then WyRSAProb_Recordset.MoveFirst()
+        ' With no runway rows, Part2 only closes the connections and quits Excel, so no
+        ' CTRL_TotProbRisk flag is set.
         If WyRSAProb_Recordset.EOF Then
             MessageBox.Show("Selected RSA has not been defined.", "Data required", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             WyRSAProb_Recordset.Close()
@@ -751,18 +751,18 @@ Partial Module General
 
         RSATotProbRsk_Recordset = CreateObject("ADODB.Recordset")
 
-        ' The runways flagged here come from the incident-probability selection globals, not from
-        ' the set just processed, so the two selections can differ.
-        If gbolAllRWYIncProb = True Then
+        ' The runways flagged here are the set just processed; for one runway the global still
+        ' holds it.
+        If gbolAllRSATotProb = True Then
             SQLstring = "SELECT * FROM [RWY_Characteristics] WHERE [Project ID] = " & gnumprojectID
         Else
-            SQLstring = "SELECT * FROM [RWY_Characteristics] WHERE [Project ID] = " & gnumprojectID & " AND [RWY_ID] = """ & Replace(gstrRWYCalcIncProb, """", """""") & """"
+            SQLstring = "SELECT * FROM [RWY_Characteristics] WHERE [Project ID] = " & gnumprojectID & " AND [RWY_ID] = """ & Replace(gstrRSACalcTotProb, """", """""") & """"
         End If
 
         ' A dynamic, optimistic recordset is needed so each row's flag can be written back with
         ' Update.
         RSATotProbRsk_Recordset.Open(SQLstring, TotProbConnection, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
-        RSATotProbRsk_Recordset.MoveFirst()
+        If Not RSATotProbRsk_Recordset.EOF Then RSATotProbRsk_Recordset.MoveFirst()
 
         Do While RSATotProbRsk_Recordset.EOF = False
 
@@ -773,10 +773,11 @@ Partial Module General
         Loop
         RSATotProbRsk_Recordset.Close()
 ' This label is reached after a normal run and from both early exits, so both connections are
-' always closed here.
+' always closed and Excel quits here.
 Part2:
         ProjectDB.Close()
         TotProbConnection.Close()
+        XL_General.Quit()
 
     End Sub
 End Module

@@ -128,7 +128,7 @@ Partial Module General
             gstrRSACalcTotProb = rstRecordsetLocParams.Fields("RWY_ID").Value
 
             'Open RSA data
-            If rstRecordsetLocParams.Fields("RSA_file_overrun").Value = Nothing Then
+            If IsDBNull(rstRecordsetLocParams.Fields("RSA_file_overrun").Value) OrElse rstRecordsetLocParams.Fields("RSA_file_overrun").Value = Nothing Then
                 ' This ends the whole run. Rows already written for earlier runways remain in
                 ' RSA_Probabilities_Risk.
                 MessageBox.Show("Geometric drawing of RSA " & gstrRSACalcTotProb & " for overruns was not found. Please verify if a drawing excel file has been created for it.", "Data required", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
@@ -140,7 +140,7 @@ Partial Module General
             ' Incident.
             excelfilename(1) = Application.StartupPath & "\My RSA Projects\" & gstrprojectfolder & "\RSA Drawings\" & rstRecordsetLocParams.Fields("RSA_file_overrun").Value
             excelfilename(2) = Application.StartupPath & "\My RSA Projects\" & gstrprojectfolder & "\RSA Drawings\" & rstRecordsetLocParams.Fields("RSA_file_overrun").Value
-            If rstRecordsetLocParams.Fields("RSA_file_undershoot").Value = Nothing Then
+            If IsDBNull(rstRecordsetLocParams.Fields("RSA_file_undershoot").Value) OrElse rstRecordsetLocParams.Fields("RSA_file_undershoot").Value = Nothing Then
                 MessageBox.Show("Geometric drawing of RSA " & gstrRSACalcTotProb & " for undershoots was not found. Please verify if a drawing excel file has been created for it.", "Data required", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 rstRecordsetLocParams.Close()
                 pb1.Visible = False
@@ -330,10 +330,9 @@ Partial Module General
                                         OpenQuery(rstAcDimens, strOpenSQLAirCran, MyADOCONNECTION, ADODB.CursorTypeEnum.adOpenUnspecified, ADODB.LockTypeEnum.adLockUnspecified, New Object() {rstNODprob.Fields("AIRCRAFT_TYPE").Value})
                                         If rstAcDimens.EOF Then
                                             rstAcDimens.Close()
-                                            ' A type found under neither code ends the loop, so
-                                            ' no later NOD rows of this incident get a result;
-                                            ' rows already added stay stored.
-                                            Exit Do
+                                            ' A type found under neither code gets no result;
+                                            ' the loop goes on with the next NOD row.
+                                            GoTo NextNODprob1
                                         End If
                                     End If
                                     ' LT = 0 would make Log(LT) infinite, so a ratio of 1
@@ -443,6 +442,7 @@ Partial Module General
                                 rstRSAProb.Fields("RSA_Prob").Value = 1 - ProbByRisk(r)
                                 rstRSAProb.Fields("Total_Prob").Value = rstNODprob.Fields("P_LDOR").Value * (1 - ProbByRisk(r))
                                 rstRSAProb.Update()
+NextNODprob1:
                                 rstNODprob.MoveNext()
                             Loop
                         End If
@@ -464,7 +464,7 @@ Partial Module General
                                         OpenQuery(rstAcDimens, strOpenSQLAirCran, MyADOCONNECTION, ADODB.CursorTypeEnum.adOpenUnspecified, ADODB.LockTypeEnum.adLockUnspecified, New Object() {rstNODprob.Fields("AIRCRAFT_TYPE").Value})
                                         If rstAcDimens.EOF Then
                                             rstAcDimens.Close()
-                                            Exit Do
+                                            GoTo NextNODprob2
                                         End If
                                     End If
                                     If LT = 0 Then
@@ -472,7 +472,7 @@ Partial Module General
                                     Else
                                         ' Log(x) / Log(10) is the base-10 logarithm; the
                                         ' result weights 'e' cells for this departure.
-                                        passing_ratio = 0.46382189239332094# * (1 / (2 * LT * 0.304)) * (3.0057 - 6.8326 * Math.Log(rstAcDimens.Fields("MTOW").Value * 0.4535924) / Math.Log(10) + 31.1482 * Math.Log(LT * 0.3048) / Math.Log(10)) ^ 2
+                                        passing_ratio = 0.46382189239332094# * (1 / (2 * LT * 0.3048)) * (3.0057 - 6.8326 * Math.Log(rstAcDimens.Fields("MTOW").Value * 0.4535924) / Math.Log(10) + 31.1482 * Math.Log(LT * 0.3048) / Math.Log(10)) ^ 2
                                     End If
                                     AircraftGrpNum = AircraftGroup(rstAcDimens.Fields("Wingspan").Value)
                                     rstAcDimens.Close()
@@ -539,6 +539,7 @@ Partial Module General
                                 rstRSAProb.Fields("RSA_Prob").Value = 1 - ProbByRisk(r)
                                 rstRSAProb.Fields("Total_Prob").Value = rstNODprob.Fields("P_TOOR").Value * (1 - ProbByRisk(r))
                                 rstRSAProb.Update()
+NextNODprob2:
                                 rstNODprob.MoveNext()
                             Loop
                         End If
@@ -551,7 +552,9 @@ Partial Module General
                         If Not rstNODprob.EOF Then 'At least one arrival is included in the NOD
                             rstNODprob.MoveFirst()
                             Do While Not rstNODprob.EOF
-                                If r <> 3 Then
+                                ' The undershoot pass looks the aircraft up too: its group
+                                ' picks the drawing layer.
+                                If r = 3 Then
                                     strOpenSQLAirCran = "SELECT [MTOW],[Wingspan] FROM [Aircraft] WHERE [ICAO_Code] = ?"
                                     OpenQuery(rstAcDimens, strOpenSQLAirCran, MyADOCONNECTION, ADODB.CursorTypeEnum.adOpenUnspecified, ADODB.LockTypeEnum.adLockUnspecified, New Object() {rstNODprob.Fields("AIRCRAFT_TYPE").Value})
                                     If rstAcDimens.EOF Then
@@ -560,13 +563,13 @@ Partial Module General
                                         OpenQuery(rstAcDimens, strOpenSQLAirCran, MyADOCONNECTION, ADODB.CursorTypeEnum.adOpenUnspecified, ADODB.LockTypeEnum.adLockUnspecified, New Object() {rstNODprob.Fields("AIRCRAFT_TYPE").Value})
                                         If rstAcDimens.EOF Then
                                             rstAcDimens.Close()
-                                            Exit Do
+                                            GoTo NextNODprob3
                                         End If
                                     End If
                                     If LT = 0 Then
                                         passing_ratio = 1
                                     Else
-                                        passing_ratio = 0.46382189239332094# * (1 / (2 * LT * 0.304)) * (3.0057 - 6.8326 * Math.Log(rstAcDimens.Fields("MTOW").Value * 0.4535924) / Math.Log(10) + 31.1482 * Math.Log(LT * 0.3048) / Math.Log(10)) ^ 2
+                                        passing_ratio = 0.46382189239332094# * (1 / (2 * LT * 0.3048)) * (3.0057 - 6.8326 * Math.Log(rstAcDimens.Fields("MTOW").Value * 0.4535924) / Math.Log(10) + 31.1482 * Math.Log(LT * 0.3048) / Math.Log(10)) ^ 2
                                     End If
                                     AircraftGrpNum = AircraftGroup(rstAcDimens.Fields("Wingspan").Value)
                                     rstAcDimens.Close()
@@ -635,6 +638,7 @@ Partial Module General
                                 rstRSAProb.Fields("RSA_Prob").Value = 1 - ProbByRisk(r)
                                 rstRSAProb.Fields("Total_Prob").Value = rstNODprob.Fields("P_LDUS").Value * (1 - ProbByRisk(r))
                                 rstRSAProb.Update()
+NextNODprob3:
                                 rstNODprob.MoveNext()
                             Loop
                         End If
@@ -645,8 +649,6 @@ Partial Module General
                 pb1.ProgressBar1.Value = jcount
 
             Next r
-
-            xlAppActive.Quit()
 
             'For the remaining risk models for lateral accidents, run this second set
             For r = 4 To 5
@@ -758,16 +760,16 @@ n1:
         Dim rstUpdateTotalRSA_Risk As ADODB.Recordset
         rstUpdateTotalRSA_Risk = CreateObject("ADODB.Recordset")
 
-        If gbolAllRWYIncProb Then
+        If gbolAllRSATotProb Then
             strLocParamsSQL = "SELECT * FROM [RWY_Characteristics] WHERE [Project ID] = " & gnumprojectID
             locParamsValues = New Object() {}
         Else
             strLocParamsSQL = "SELECT * FROM [RWY_Characteristics] WHERE [Project ID] = " & gnumprojectID & " AND [RWY_ID] = ?"
-            locParamsValues = New Object() {gstrRWYCalcIncProb}
+            locParamsValues = New Object() {gstrRSACalcTotProb}
         End If
 
         OpenQuery(rstUpdateTotalRSA_Risk, strLocParamsSQL, MyADOCONNECTION, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic, locParamsValues)
-        rstUpdateTotalRSA_Risk.MoveFirst()
+        If Not rstUpdateTotalRSA_Risk.EOF Then rstUpdateTotalRSA_Risk.MoveFirst()
 
         While Not rstUpdateTotalRSA_Risk.EOF
             ' Marks each selected runway as having its total probabilities calculated.
@@ -778,9 +780,10 @@ n1:
 
         rstUpdateTotalRSA_Risk.Close()
 
-' Both early exits and the normal path close the two connections here.
+' Both early exits and the normal path close the two connections and quit Excel here.
 nnn:        MyADOBDDCONNECTION.Close()
         MyADOCONNECTION.Close()
+        xlAppActive.Quit()
 
     End Sub
 

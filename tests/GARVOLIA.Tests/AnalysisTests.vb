@@ -96,11 +96,14 @@ Public Class AnalysisTests
             form.ComboBox1.SelectedIndex = 1
             form.ComboBox2.SelectedIndex = 0
             form.cmdIncProb.PerformClick()
+            ' The risk run marks its own runway, whatever the incident list shows meanwhile.
+            form.ComboBox1.SelectedIndex = 0
             form.ComboBox2.SelectedIndex = 1
             form.cmdRisk.PerformClick()
         End Using
         Assert.Equal("27", Scalar(gdbproject, "SELECT group_concat(RUNWAY_ID) FROM NOD_Probabilities JOIN NOD_Final USING (NOD_ID)"))
         Assert.Equal("27", Scalar(gdbproject, "SELECT group_concat(RSA) FROM RSA_Probabilities_Risk"))
+        Assert.Equal("27", Scalar(gdbmainname, "SELECT group_concat(RWY_ID) FROM RWY_Characteristics WHERE CTRL_TotProbRisk"))
         Directory.Delete(Path.Combine(Application.StartupPath, "My RSA Projects", gstrprojectfolder), True)
     End Sub
 
