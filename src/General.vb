@@ -1,5 +1,3 @@
-Imports VB = Microsoft.VisualBasic
-
 Partial Module General
 
 

@@ -1,5 +1,5 @@
-Module Module_1
-    Sub main()
+Module Startup
+    Sub Main()
 
         ' Show returns at once; main does not wait for the window to close.
         frmMain.Show()
