@@ -19,7 +19,7 @@ Public Class ModelParameters
 
     End Sub
 
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub ModelParameters_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Both adapters have ClearBeforeFill set, so each Fill replaces the table's rows instead
         ' of appending to them.
         Me.Frequency_Model_ParametersTableAdapter.Fill(Me.ZENVIREL408_mainDataSet.Frequency_Model_Parameters)

@@ -3,7 +3,6 @@ Imports System.IO
 Imports ADODB.Recordset
 Imports ADODB
 Imports Excel = Microsoft.Office.Interop.Excel
-Imports VB = Microsoft.VisualBasic
 Public Class OutputAPTResults
 
     Private Sub OutputResults_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -39,9 +38,9 @@ Public Class OutputAPTResults
             Dim objXLWorkbook As Excel.Workbook
 
             'Initialize Excel
-            objXLApp = CType(VB.CreateObject("Excel.Application"), Excel.Application)
+            objXLApp = CreateObject("Excel.Application")
 
-            objXLWorkbook = CType(objXLApp.Workbooks.Open(OpenFileDialog1.FileName), Excel.Workbook)
+            objXLWorkbook = objXLApp.Workbooks.Open(OpenFileDialog1.FileName)
             objXLApp.WindowState = Excel.XlWindowState.xlMaximized
             ' Excel is handed to the user; this form never closes the workbook or quits Excel.
             objXLApp.Visible = True

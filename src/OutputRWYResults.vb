@@ -47,7 +47,7 @@ Public Class OutputRWYResults
         OpenFileDialog1.Title = "Select Histogram Excel File"
         OpenFileDialog1.ShowDialog()
         If OpenFileDialog1.FileName <> "" Then
-            Dim objXLApp As Excel.Application = CType(CreateObject("Excel.Application"), Excel.Application)
+            Dim objXLApp As Excel.Application = CreateObject("Excel.Application")
             objXLApp.Workbooks.Open(OpenFileDialog1.FileName)
             objXLApp.WindowState = Excel.XlWindowState.xlMaximized
             objXLApp.Visible = True

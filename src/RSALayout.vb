@@ -22,7 +22,7 @@ Public Class RSALayout
 
     End Sub
 
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub RSALayout_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ConvertBindingsAsNet(Me)
 
         ' Loads every runway row, then the filter shows only those of the current project.

@@ -69,11 +69,11 @@ Public Class ViewOperations
 
 
         Dim rsResults As ADODB.Recordset
-        Dim rsRWAMatrix As ADODB.Recordset 'This is the table within the database containing the Base Case definitions.
+        Dim rsRWY As ADODB.Recordset
 
 
         rsResults = CreateObject("ADODB.Recordset")     'The ADODB recordset will contain the results that already exist in the database
-        rsRWAMatrix = CreateObject("ADODB.Recordset")
+        rsRWY = CreateObject("ADODB.Recordset")
         Dim strSQL As String
 
         strSQL = "SELECT * FROM [" & "NOD_Final" & "]" 'This will open the entire table
@@ -109,21 +109,21 @@ Public Class ViewOperations
         ' dialog is then cancelled. Only runways of the current project ID in the main database
         ' are touched.
         strSQL = "SELECT * FROM [" & "RWY_Characteristics" & "] WHERE [" & "Project ID" & "] = " & GlobalVariables.gnumprojectID
-        rsRWAMatrix.Open(strSQL, cnMainDB, ADODB.CursorTypeEnum.adOpenDynamic, _
+        rsRWY.Open(strSQL, cnMainDB, ADODB.CursorTypeEnum.adOpenDynamic, _
                                        ADODB.LockTypeEnum.adLockOptimistic)
 
-        If rsRWAMatrix.EOF = False Then
-            rsRWAMatrix.MoveFirst()
-            Do While rsRWAMatrix.EOF = False
-                rsRWAMatrix.Fields("CTRL_IncProb").Value = False
-                rsRWAMatrix.Fields("CTRL_TotProb").Value = False
-                rsRWAMatrix.Fields("CTRL_TotProbRisk").Value = False
-                rsRWAMatrix.Fields("CTRL_Verify_Inputs").Value = False
-                rsRWAMatrix.Update()
-                rsRWAMatrix.MoveNext()
+        If rsRWY.EOF = False Then
+            rsRWY.MoveFirst()
+            Do While rsRWY.EOF = False
+                rsRWY.Fields("CTRL_IncProb").Value = False
+                rsRWY.Fields("CTRL_TotProb").Value = False
+                rsRWY.Fields("CTRL_TotProbRisk").Value = False
+                rsRWY.Fields("CTRL_Verify_Inputs").Value = False
+                rsRWY.Update()
+                rsRWY.MoveNext()
             Loop
         End If
-        rsRWAMatrix.Close()
+        rsRWY.Close()
         rsResults.Close()
         rsResults = Nothing
 
@@ -305,11 +305,11 @@ skip:
         sppath = Application.StartupPath & "\" & "Template - HOD Input File.xltx"
 
 
-        Dim y As Excel.Application = CreateObject("Excel.Application")
+        Dim objExcel As Excel.Application = CreateObject("Excel.Application")
         ' Workbooks.Open without Editable opens a new workbook based on the template, so the .xltx
         ' file itself is not modified.
-        Dim MyBook As Excel.Workbook = y.Workbooks.Open(sppath)
-        y.WindowState = Excel.XlWindowState.xlMaximized
-        y.Visible = True
+        Dim MyBook As Excel.Workbook = objExcel.Workbooks.Open(sppath)
+        objExcel.WindowState = Excel.XlWindowState.xlMaximized
+        objExcel.Visible = True
     End Sub
 End Class

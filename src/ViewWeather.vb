@@ -135,10 +135,10 @@ Public Class ViewWeather
     End Sub
 
     Private Sub cmdCreateNew_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCreateNew.Click
-        Dim y As Excel.Application = CreateObject("Excel.Application")
-        y.Workbooks.Open(Application.StartupPath & "\" & "Template - Weather Input File.xltx")
-        y.WindowState = Excel.XlWindowState.xlMaximized
-        y.Visible = True
+        Dim objExcel As Excel.Application = CreateObject("Excel.Application")
+        objExcel.Workbooks.Open(Application.StartupPath & "\" & "Template - Weather Input File.xltx")
+        objExcel.WindowState = Excel.XlWindowState.xlMaximized
+        objExcel.Visible = True
     End Sub
 
 End Class

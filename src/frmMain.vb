@@ -190,8 +190,8 @@ Public Class frmMain
 
         ' Unlike the full analysis, the simplified analysis opens without calling
         ' InputDataVerification first.
-        Dim pRunAnalysis As New SimplAnalysis
-        pRunAnalysis.ShowDialog(Me)
+        Dim pSimplAnalysis As New SimplAnalysis
+        pSimplAnalysis.ShowDialog(Me)
     End Sub
 
 End Class
