@@ -301,9 +301,7 @@ line1:
         ' written.
         cmdinput.CommandText = "SELECT * FROM [RWY_Characteristics] WHERE [Project ID] = " & gnumprojectID & " AND [RWY_ID] = ?"
         cmdinput.Parameters.Append(cmdinput.CreateParameter("RWY_ID", ADODB.DataTypeEnum.adVarWChar, ADODB.ParameterDirectionEnum.adParamInput, 255, If(strrsaID, "")))
-        ' 2 and 3 are adOpenDynamic and adLockOptimistic, so the recordset can be edited and
-        ' updated.
-        myrstinput.Open(cmdinput, , 2, 3)
+        myrstinput.Open(cmdinput, , ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
 
         If Not myrstinput.EOF Then
             ' confirmar se existe referencia e edita
@@ -500,7 +498,7 @@ line1:
             cmdinput.ActiveConnection = mydbinput
             cmdinput.CommandText = "SELECT * FROM [RWY_Characteristics] WHERE [Project ID] = " & gnumprojectID & " AND [RWY_ID] = ?"
             cmdinput.Parameters.Append(cmdinput.CreateParameter("RWY_ID", ADODB.DataTypeEnum.adVarWChar, ADODB.ParameterDirectionEnum.adParamInput, 255, If(strRSA, "")))
-            myrstinput.Open(cmdinput, , 2, 3)
+            myrstinput.Open(cmdinput, , ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
 
             ' This block runs even when the dialog was cancelled. It then writes whatever the
             ' veer-off box already holds. Only the row named by RSA is written here; the selected
@@ -518,7 +516,7 @@ line1:
             myrstinput.Close()
 
             ' The same command is reopened to write the crossed widths.
-            myrstinput.Open(cmdinput, , 2, 3)
+            myrstinput.Open(cmdinput, , ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
 
             If Not myrstinput.EOF Then
                 ' confirmar se existe referencia e edita
@@ -627,7 +625,7 @@ line2:
         cmdinput.ActiveConnection = mydbinput
         cmdinput.CommandText = "SELECT * FROM [RWY_Characteristics] WHERE [Project ID] = " & gnumprojectID & " AND [RWY_ID] = ?"
         cmdinput.Parameters.Append(cmdinput.CreateParameter("RWY_ID", ADODB.DataTypeEnum.adVarWChar, ADODB.ParameterDirectionEnum.adParamInput, 255, If(strRSA, "")))
-        myrstinput.Open(cmdinput, , 2, 3)
+        myrstinput.Open(cmdinput, , ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
 
         If Not myrstinput.EOF Then
             ' confirmar se existe referencia e edita

@@ -99,9 +99,8 @@ Public Class RunAnalysis
                 Dim rsNOD As ADODB.Recordset
                 rsNOD = CreateObject("ADODB.Recordset")
                 strsql = "SELECT * FROM [NOD_Probabilities]"
-                ' Cursor type 0 is forward-only and lock type 3 is optimistic. Only EOF is tested,
-                ' so any row in the table triggers the overwrite prompt.
-                rsNOD.Open(strsql, cn, 0, 3)
+                ' Only EOF is tested, so any row in the table triggers the overwrite prompt.
+                rsNOD.Open(strsql, cn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockOptimistic)
 
                 If Not rsNOD.EOF Then
                     response = MessageBox.Show("There are results already computed for this project. Overwrite existing results?", "Project Analysis", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
@@ -126,8 +125,7 @@ Public Class RunAnalysis
             ' is doubled. For example, 09"L becomes "09""L".
             strsql = "SELECT * FROM [RWY_Characteristics] WHERE [Project ID] = " & gnumprojectID & " AND [RWY_ID] = " & Chr(34) & Replace(gstrRWYCalcIncProb, Chr(34), Chr(34) & Chr(34)) & Chr(34)
         End If
-        ' Cursor type 2 is dynamic and lock type 3 is optimistic.
-        rs.Open(strsql, conn, 2, 3)
+        rs.Open(strsql, conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
 
         rs.MoveFirst()
         ' A single runway without CTRL_Verify_Inputs makes the whole run go through Verify_Input.
@@ -233,7 +231,7 @@ Public Class RunAnalysis
             rsNOD = CreateObject("ADODB.Recordset")
             Dim strsql As String
             strsql = "SELECT * FROM [RSA_Probabilities]"
-            rsNOD.Open(strsql, cn, 0, 3)
+            rsNOD.Open(strsql, cn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockOptimistic)
 
             If Not rsNOD.EOF Then
                 response = MessageBox.Show("There are results already computed for this project. Overwrite existing results?", "Project Analysis", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
@@ -281,7 +279,7 @@ Public Class RunAnalysis
             rsNOD = CreateObject("ADODB.Recordset")
             Dim strsql As String
             strsql = "SELECT * FROM [RSA_Probabilities_Risk]"
-            rsNOD.Open(strsql, cn, 0, 3)
+            rsNOD.Open(strsql, cn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockOptimistic)
 
             If Not rsNOD.EOF Then
                 response = MessageBox.Show("There are results already computed for this project. Overwrite existing results?", "Project Analysis", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
