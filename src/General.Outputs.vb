@@ -434,7 +434,7 @@ ExitMissData:
         Do While Not rsData.EOF
             ' NOD_ID is concatenated without quotes, so it is treated as numeric. One DELETE runs
             ' per NOD_Final record.
-            strSQL = "DELETE * FROM [NOD_Probabilities] WHERE [NOD_ID] = " & CStr(rsData.Fields("NOD_ID").Value)
+            strSQL = "DELETE * FROM [NOD_Probabilities] WHERE [NOD_ID] = " & rsData.Fields("NOD_ID").Value
             db.Execute(strSQL, lngRec)
             rsData.MoveNext()
         Loop

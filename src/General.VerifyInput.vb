@@ -64,7 +64,7 @@ Partial Module General
                 strSQL = "SELECT * FROM [NOD_Final] WHERE [RUNWAY_ID] = """ & Replace(rsRWY.Fields("RWY_ID").Value & "", """", """""") & """"
                 rsNOD.Open(strSQL, dbproject, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockOptimistic)
                 If rsNOD.EOF Then
-                    MessageBox.Show(CStr("NOD table has no tower records for RWY " & rsRWY.Fields("RWY_ID").Value & "."), "Data required", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                    MessageBox.Show("NOD table has no tower records for RWY " & rsRWY.Fields("RWY_ID").Value & ".", "Data required", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                     ' A runway with no NOD records fails and ends the whole run. The later
                     ' runways, the climate checks and the stored CTRL_Verify_Inputs are skipped.
                     gbolVerifyInput = False

@@ -126,7 +126,7 @@ Partial Module General
             'turn off calculation for faster processing
             MyExcel.Calculation = Microsoft.Office.Interop.Excel.XlCalculation.xlCalculationManual
 
-            ExcelTable = DirectCast(ExcelWorkBook.Worksheets(7), Microsoft.Office.Interop.Excel.Worksheet)
+            ExcelTable = ExcelWorkBook.Worksheets(7)
             ' Sheet 7 stays unprotected until it is protected again just before saving.
             ExcelTable.Unprotect()
 
@@ -288,7 +288,7 @@ Partial Module General
                     Loop
                     ProbTable.MoveFirst()
 
-                    ExcelTable = DirectCast(ExcelWorkBook.Worksheets(cntSheet), Microsoft.Office.Interop.Excel.Worksheet)
+                    ExcelTable = ExcelWorkBook.Worksheets(cntSheet)
                     ' G1 holds the total, and data rows start at row 2, one below A1.
                     ExcelTable.Range("G1").Value = CountNODTotal
                     cntRows = 1
@@ -345,7 +345,7 @@ Partial Module General
                 Loop
                 ProbTable.MoveFirst()
 
-                ExcelTable = DirectCast(ExcelWorkBook.Worksheets(6), Microsoft.Office.Interop.Excel.Worksheet)
+                ExcelTable = ExcelWorkBook.Worksheets(6)
                 ExcelTable.Range("G1").Value = CountNODTotal
                 cntRows = 1
                 With ExcelTable
@@ -365,12 +365,12 @@ Partial Module General
                 sqlstring = "SELECT * FROM [Project_Characteristics] WHERE [Project ID] = " & gnumprojectID
                 Projtable2.Open(sqlstring, dbmain)
 
-                ExcelTable = DirectCast(ExcelWorkBook.Worksheets(7), Microsoft.Office.Interop.Excel.Worksheet)
+                ExcelTable = ExcelWorkBook.Worksheets(7)
 
                 ExcelTable.Range("E13").Value = Projtable2.Fields("TLS").Value
                 ExcelTable.Range("C17").Value = Projtable2.Fields("Analyst").Value
 
-                ExcelTable = DirectCast(ExcelWorkBook.Worksheets(9), Microsoft.Office.Interop.Excel.Worksheet)
+                ExcelTable = ExcelWorkBook.Worksheets(9)
                 ' Sheet 9 is protected again after the runway rows are trimmed.
                 ExcelTable.Unprotect()
 
@@ -407,7 +407,7 @@ Partial Module General
                 sqlstring = "SELECT * FROM [RWY_Characteristics] WHERE [Project ID] = " & gnumprojectID
                 Projtable2.Open(sqlstring, dbmain)
 
-                ExcelTable = DirectCast(ExcelWorkBook.Worksheets(9), Microsoft.Office.Interop.Excel.Worksheet)
+                ExcelTable = ExcelWorkBook.Worksheets(9)
                 Projtable2.MoveFirst()
 
                 ' Runway rows start at row 24. After the loop, cnt is the runway count used to
@@ -437,7 +437,7 @@ Partial Module General
                 ExcelTable.Protect(DrawingObjects:=True, contents:=True, Scenarios:=True, AllowDeletingColumns:=True)
 
                 'Read airport details for results sheet 1st page
-                ExcelTable = DirectCast(ExcelWorkBook.Worksheets(7), Microsoft.Office.Interop.Excel.Worksheet)
+                ExcelTable = ExcelWorkBook.Worksheets(7)
                 ExcelTable.Range("C15").Value = gstrairportname
                 ExcelTable.Range("C16").Value = Date.Today
 

@@ -134,8 +134,8 @@ Partial Module General
 
             rsPC.MoveFirst()
 
-            Dim l1 As ProgressBar
-            l1 = New ProgressBar
+            Dim frmProgress As ProgressBar
+            frmProgress = New ProgressBar
             While rsPC.EOF = False
                 'open template file (Template - RWY Output)
                 strpath = Application.StartupPath & "\Template - RWY Output.xlsx"
@@ -148,11 +148,11 @@ Partial Module General
                 Dim cnt As Short
                 cnt = 0
                 ' Three steps: the two LDVO/TOVO sheets, then the summary sheet.
-                l1.ProgressBar1.Maximum = 3
-                l1.ProgressBar1.Step = 1
-                l1.Visible = True
-                l1.Text = "Creating Output for RSA " & rsPC.Fields("RWY_ID").Value & "..."
-                l1.ProgressBar1.Value = cnt
+                frmProgress.ProgressBar1.Maximum = 3
+                frmProgress.ProgressBar1.Step = 1
+                frmProgress.Visible = True
+                frmProgress.Text = "Creating Output for RSA " & rsPC.Fields("RWY_ID").Value & "..."
+                frmProgress.ProgressBar1.Value = cnt
 
                 For i = 4 To 5
                     'Can't create Pivot Tables programmaticaly, so erase all data and add data to tables.
@@ -202,7 +202,7 @@ Partial Module General
                                 intSubTotal = intSubTotal + rs.Fields("CountOfNOD").Value
                                 ' Example: counts 2, 3, 5 give a total of 10, so column C reads
                                 ' 20, 50, 100.
-                                .Offset(intHRow, 2).Value = CDbl(intSubTotal) / CDbl(intTotal) * 100
+                                .Offset(intHRow, 2).Value = intSubTotal / intTotal * 100
                                 intHRow = intHRow + 1
                                 rs.MoveNext()
                             End While
@@ -210,7 +210,7 @@ Partial Module General
                     End If
                     rs.Close()
                     cnt = cnt + 1
-                    l1.ProgressBar1.Value = cnt
+                    frmProgress.ProgressBar1.Value = cnt
                 Next i
 
                 If Type = "Normal" Then
@@ -246,7 +246,7 @@ Partial Module General
                             .Offset(intHRow, 0).Value = rs.Fields("Total_Prob").Value
                             .Offset(intHRow, 1).Value = rs.Fields("CountOfNOD").Value
                             intSubTotal = intSubTotal + rs.Fields("CountOfNOD").Value
-                            .Offset(intHRow, 2).Value = CDbl(intSubTotal) / CDbl(intTotal) * 100
+                            .Offset(intHRow, 2).Value = intSubTotal / intTotal * 100
                             intHRow = intHRow + 1
                             rs.MoveNext()
                         End While
@@ -287,7 +287,7 @@ Partial Module General
                             .Offset(intHRow, 0).Value = rs.Fields("Total_Prob").Value
                             .Offset(intHRow, 1).Value = rs.Fields("CountOfNOD").Value
                             intSubTotal = intSubTotal + rs.Fields("CountOfNOD").Value
-                            .Offset(intHRow, 2).Value = CDbl(intSubTotal) / CDbl(intTotal) * 100
+                            .Offset(intHRow, 2).Value = intSubTotal / intTotal * 100
                             intHRow = intHRow + 1
                             rs.MoveNext()
                         End While
@@ -409,7 +409,7 @@ Partial Module General
                 'completes histogram sheet
 
                 cnt = cnt + 1
-                l1.ProgressBar1.Value = cnt
+                frmProgress.ProgressBar1.Value = cnt
                 ' Activating the summary sheet makes the saved workbook open on it.
                 ExcelSheet.Activate()
 
@@ -473,8 +473,8 @@ NextRSA:
                 rsPC.MoveNext()
                 ' Resets and hides the progress form between runways. The same form is reused for
                 ' the next one.
-                l1.ProgressBar1.Value = 0
-                l1.Visible = False
+                frmProgress.ProgressBar1.Value = 0
+                frmProgress.Visible = False
 
             End While
 

@@ -9,7 +9,7 @@ Partial Module General
         Dim dblIn(10) As Double, dblIn2(10) As Double
         Dim dblprobs(12, 2) As Double
         Dim dblTOVO(1, 12) As Double
-        Dim dblRwyName(2) As String
+        Dim strRwyName(2) As String
         Dim rs1, rs2, rsProjChar As ADODB.Recordset
         Dim dbConnection, dbProjConnection As ADODB.Connection
         Dim dblaux4, dbllow, dblx, y3, y4 As Double
@@ -105,7 +105,7 @@ Partial Module General
         Else
             'Calculating TOVO and LDVO risk values for RSAs
             intVO = 0
-            ' The runways are counted first so that dblTOVO and dblRwyName can be sized. The
+            ' The runways are counted first so that dblTOVO and strRwyName can be sized. The
             ' recordset is then rewound for the main pass.
             Do While rs2.EOF = False
                 intVO = intVO + 1
@@ -115,7 +115,7 @@ Partial Module General
 
             ' counterproc indexes these arrays from 1 to intVO. It cannot exceed intVO because
             ' both loops walk the same recordset.
-            ReDim dblTOVO(intVO, 12), dblRwyName(intVO)
+            ReDim dblTOVO(intVO, 12), strRwyName(intVO)
 
             'initializing progress bar
             frmProgBar = New ProgressBar
@@ -591,7 +591,7 @@ Partial Module General
                 frmProgBar.ProgressBar1.Value = 1
                 frmProgBar.ProgressBar1.Value = 0
 
-                dblRwyName(counterproc) = gstrRSACalcTotProb
+                strRwyName(counterproc) = gstrRSACalcTotProb
 
                 For intI = 1 To 6
                     ' Each runway's risk is right plus left plus 0.22, scaled by the fixed LDVO
@@ -622,7 +622,7 @@ Partial Module General
 
             For intI = 1 To intVO
                 With xlWkSht.Range("G5")
-                    .Offset(0, intI - 1).Value = dblRwyName(intI)
+                    .Offset(0, intI - 1).Value = strRwyName(intI)
                     For intaux = 1 To 6
                         ' Each runway cell gets an equal share. With 2 runways, 1/12 (about
                         ' 0.0833) goes in each of the 6 rows.
@@ -630,13 +630,13 @@ Partial Module General
                     Next
                 End With
                 With xlWkSht.Range("Y5")
-                    .Offset(0, intI - 1).Value = dblRwyName(intI)
+                    .Offset(0, intI - 1).Value = strRwyName(intI)
                     For intaux = 1 To 6
                         .Offset(intaux, intI - 1).Value = 1 / (intVO * 6)
                     Next
                 End With
                 With xlWkSht.Range("G17")
-                    .Offset(0, intI - 1).Value = dblRwyName(intI)
+                    .Offset(0, intI - 1).Value = strRwyName(intI)
                     .Offset(1, intI - 1).Value = dblTOVO(intI, 1)
                     .Offset(2, intI - 1).Value = dblTOVO(intI, 2)
                     .Offset(3, intI - 1).Value = dblTOVO(intI, 3)
@@ -645,7 +645,7 @@ Partial Module General
                     .Offset(6, intI - 1).Value = dblTOVO(intI, 6)
                 End With
                 With xlWkSht.Range("Y17")
-                    .Offset(0, intI - 1).Value = dblRwyName(intI)
+                    .Offset(0, intI - 1).Value = strRwyName(intI)
                     .Offset(1, intI - 1).Value = dblTOVO(intI, 7)
                     .Offset(2, intI - 1).Value = dblTOVO(intI, 8)
                     .Offset(3, intI - 1).Value = dblTOVO(intI, 9)
@@ -654,7 +654,7 @@ Partial Module General
                     .Offset(6, intI - 1).Value = dblTOVO(intI, 12)
                 End With
                 With xlWkSht.Range("G27")
-                    .Offset(0, intI - 1).Value = dblRwyName(intI)
+                    .Offset(0, intI - 1).Value = strRwyName(intI)
                 End With
             Next
 
