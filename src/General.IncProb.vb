@@ -8,13 +8,13 @@ Partial Module General
 
         Dim logflt, logptest, logrerun As Boolean
         Dim logit, rwyhdg, xwind As Double
-        Dim x1, x2, h, dh, k, AB, DCLASS, ECLASS, FCLASS, TURBO, FOREIGN, LOWCIG, MEDCIG, _
+        Dim intYear, intMonth, intDay, intHour, k, AB, DCLASS, ECLASS, FCLASS, TURBO, FOREIGN, LOWCIG, MEDCIG, _
             VL, LL, ML, HL, MW, HW, VHW, STORM, ICING, SNOW, FOG, RAIN, COLD, COOL, HOT, _
             NONHUB, TERRAIN, CAR, GAV As Integer
-        Dim p As String
+        Dim strSQL As String
         Dim dtRain As Date
-        Dim DB As ADODB.Connection
         Dim DBmain As ADODB.Connection
+        Dim DBproject As ADODB.Connection
         Dim rst_NOD As ADODB.Recordset
         Dim rst_MidNOD As ADODB.Recordset
         Dim rst_CLIMATE As ADODB.Recordset
@@ -24,12 +24,12 @@ Partial Module General
 
         ' Aircraft and project tables are read from the main database, while NOD,
         ' NOD_Probabilities and Climate come from the project database.
-        DB = New ADODB.Connection
-        DB.Provider = "Microsoft.Jet.OLEDB.4.0"
-        DB.Open(gdbmainname)
         DBmain = New ADODB.Connection
         DBmain.Provider = "Microsoft.Jet.OLEDB.4.0"
-        DBmain.Open(gdbproject)
+        DBmain.Open(gdbmainname)
+        DBproject = New ADODB.Connection
+        DBproject.Provider = "Microsoft.Jet.OLEDB.4.0"
+        DBproject.Open(gdbproject)
 
         rst_NOD = CreateObject("ADODB.Recordset")
         rst_MidNOD = CreateObject("ADODB.Recordset")
@@ -45,13 +45,13 @@ Partial Module General
 
 
         If gbolAllRWYIncProb = True Then
-            p = "SELECT * FROM [NOD_Final]"
+            strSQL = "SELECT * FROM [NOD_Final]"
         Else
             ' Double quotes are doubled so a runway ID containing a quote stays inside the Jet
             ' string literal.
-            p = "SELECT * FROM [NOD_Final] WHERE [RUNWAY_ID] = """ & Replace(gstrRWYCalcIncProb, """", """""") & """"
+            strSQL = "SELECT * FROM [NOD_Final] WHERE [RUNWAY_ID] = """ & Replace(gstrRWYCalcIncProb, """", """""") & """"
         End If
-        rst_NOD.Open(p, DBmain, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockOptimistic)
+        rst_NOD.Open(strSQL, DBproject, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockOptimistic)
 
 
         'Error if NOD (TABLE: NOD_Final) is empty
@@ -62,8 +62,8 @@ Partial Module General
             GoTo END_Renamed
         End If
 
-        p = "SELECT * FROM [Project_Characteristics] WHERE [Project ID] = " & gnumprojectID
-        rst_AirportData.Open(p, DB, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+        strSQL = "SELECT * FROM [Project_Characteristics] WHERE [Project ID] = " & gnumprojectID
+        rst_AirportData.Open(strSQL, DBmain, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
 
         'Error if Project_Charcteristics (TABLE: Project_Characteristics) is empty
         If rst_AirportData.EOF Then
@@ -76,7 +76,7 @@ Partial Module General
         rst_AirportData.MoveFirst()
 
 
-        rst_MidNOD.Open("[NOD_Probabilities]", DBmain, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockOptimistic)
+        rst_MidNOD.Open("[NOD_Probabilities]", DBproject, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockOptimistic)
 
         Dim frm As ProgressBar = New ProgressBar
 
@@ -109,14 +109,14 @@ Partial Module General
                     logflt = True
 
                     'Determine if event shows up in Climate and Aircraft tables
-                    x1 = Year(rst_NOD.Fields("ACTUAL_DATE").Value)
-                    x2 = Month(rst_NOD.Fields("ACTUAL_DATE").Value)
-                    h = Microsoft.VisualBasic.DateAndTime.Day(rst_NOD.Fields("ACTUAL_DATE").Value)
-                    dh = Hour(rst_NOD.Fields("ACTUAL_DATE").Value)
+                    intYear = Year(rst_NOD.Fields("ACTUAL_DATE").Value)
+                    intMonth = Month(rst_NOD.Fields("ACTUAL_DATE").Value)
+                    intDay = Microsoft.VisualBasic.DateAndTime.Day(rst_NOD.Fields("ACTUAL_DATE").Value)
+                    intHour = Hour(rst_NOD.Fields("ACTUAL_DATE").Value)
                     ' Year, month, day and hour are compared separately, so minutes are ignored:
                     ' an operation at 14:47 matches a climate row stamped anywhere in hour 14.
-                    p = "SELECT * FROM [Climate] WHERE YEAR([DateTime]) = " & x1 & " AND MONTH([DateTime]) = " & x2 & " AND DAY([DateTime]) = " & h & " AND HOUR([DateTime]) = " & dh
-                    rst_CLIMATE.Open(p, DBmain)
+                    strSQL = "SELECT * FROM [Climate] WHERE YEAR([DateTime]) = " & intYear & " AND MONTH([DateTime]) = " & intMonth & " AND DAY([DateTime]) = " & intDay & " AND HOUR([DateTime]) = " & intHour
+                    rst_CLIMATE.Open(strSQL, DBproject)
 
                     If rst_CLIMATE.EOF Then
                         rst_NOD.Fields("CTRL_Climate").Value = True
@@ -126,12 +126,12 @@ Partial Module General
 
                     ' The ICAO code is tried first and the IATA code only if that finds nothing;
                     ' appending "" turns a Null type into an empty string.
-                    p = "SELECT * FROM [Aircraft] WHERE [ICAO_Code] = """ & Replace(rst_NOD.Fields("AIRCRAFT_TYPE").Value & "", """", """""") & """"
-                    rst_AIRCRAFT.Open(p, DB)
+                    strSQL = "SELECT * FROM [Aircraft] WHERE [ICAO_Code] = """ & Replace(rst_NOD.Fields("AIRCRAFT_TYPE").Value & "", """", """""") & """"
+                    rst_AIRCRAFT.Open(strSQL, DBmain)
                     If rst_AIRCRAFT.EOF Then
                         rst_AIRCRAFT.Close()
-                        p = "SELECT * FROM [Aircraft] WHERE [IATA_Code] = """ & Replace(rst_NOD.Fields("AIRCRAFT_TYPE").Value & "", """", """""") & """"
-                        rst_AIRCRAFT.Open(p, DB)
+                        strSQL = "SELECT * FROM [Aircraft] WHERE [IATA_Code] = """ & Replace(rst_NOD.Fields("AIRCRAFT_TYPE").Value & "", """", """""") & """"
+                        rst_AIRCRAFT.Open(strSQL, DBmain)
                         If rst_AIRCRAFT.EOF Then
                             rst_NOD.Fields("CTRL_Aircraft").Value = True
                             logflt = False
@@ -314,8 +314,8 @@ Partial Module General
                         ' rolls back across midnight, so 01:30 looks at 22:00 to 22:59 of the
                         ' previous day.
                         dtRain = DateAdd(DateInterval.Hour, -3, rst_NOD.Fields("ACTUAL_DATE").Value)
-                        p = "SELECT * FROM [Climate] WHERE YEAR([DateTime]) = " & Year(dtRain) & " AND MONTH([DateTime]) = " & Month(dtRain) & " AND DAY([DateTime]) = " & Microsoft.VisualBasic.DateAndTime.Day(dtRain) & " AND HOUR([DateTime]) = " & Hour(dtRain)
-                        rst_CLIMATE.Open(p, DBmain)
+                        strSQL = "SELECT * FROM [Climate] WHERE YEAR([DateTime]) = " & Year(dtRain) & " AND MONTH([DateTime]) = " & Month(dtRain) & " AND DAY([DateTime]) = " & Microsoft.VisualBasic.DateAndTime.Day(dtRain) & " AND HOUR([DateTime]) = " & Hour(dtRain)
+                        rst_CLIMATE.Open(strSQL, DBproject)
                         If rst_CLIMATE.EOF Then
                             ' Missing rain data only adds a comment; probabilities are still
                             ' computed with Wet left False.
@@ -386,11 +386,11 @@ L1:
         ' The runway selection follows the same all-or-one choice as the NOD query, so only the
         ' processed runways are marked as calculated.
         If gbolAllRWYIncProb = True Then
-            p = "SELECT * FROM [RWY_Characteristics] WHERE [Project ID] = " & gnumprojectID
+            strSQL = "SELECT * FROM [RWY_Characteristics] WHERE [Project ID] = " & gnumprojectID
         Else
-            p = "SELECT * FROM [RWY_Characteristics] WHERE [Project ID] = " & gnumprojectID & " AND [RWY_ID] = """ & Replace(gstrRWYCalcIncProb, """", """""") & """"
+            strSQL = "SELECT * FROM [RWY_Characteristics] WHERE [Project ID] = " & gnumprojectID & " AND [RWY_ID] = """ & Replace(gstrRWYCalcIncProb, """", """""") & """"
         End If
-        rst_Runway_characteristic.Open(p, DB, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+        rst_Runway_characteristic.Open(strSQL, DBmain, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
         rst_Runway_characteristic.MoveFirst()
         Do While Not rst_Runway_characteristic.EOF
 
@@ -401,7 +401,7 @@ L1:
         rst_Runway_characteristic.Close()
 END_Renamed:
 
+        DBproject.Close()
         DBmain.Close()
-        DB.Close()
     End Sub
 End Module

@@ -13,7 +13,7 @@ Partial Module General
         Dim rerun As Boolean
         Dim rstAircraft As New ADODB.Recordset
 
-        Dim i, j, k As Integer
+        Dim intYear, intMonth, intDay As Integer
         Dim bound As String
         Dim hourprecis As Date
         Dim chk_clim As Boolean
@@ -53,7 +53,7 @@ Partial Module General
         Dim rstSearch As ADODB.Recordset
         Dim Ser_Aircraft As String
         Dim RDR As Double
-        Dim Counts As Integer
+        Dim intHour As Integer
 
         Dim mip As Boolean
         Dim rwy_listError As String
@@ -111,7 +111,7 @@ Partial Module General
                      ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockOptimistic)
 
         Dim ProgressNo As Integer
-        Dim frmSource As New ProgressBar
+        Dim frmProgress As New ProgressBar
 
         ' The records are counted in a first pass only to size the progress bar.
         rstNOD.MoveFirst()
@@ -122,16 +122,16 @@ Partial Module General
         Loop
 
         ' Dimension number of records and start progress bar
-        frmSource.Width = 500
-        frmSource.ProgressBar1.Left = 115
-        frmSource.Text = "Calculating Probability of Incident-Frequency..."
+        frmProgress.Width = 500
+        frmProgress.ProgressBar1.Left = 115
+        frmProgress.Text = "Calculating Probability of Incident-Frequency..."
 
-        frmSource.ProgressBar1.Maximum = ProgressNo
-        frmSource.ProgressBar1.Step = 100
+        frmProgress.ProgressBar1.Maximum = ProgressNo
+        frmProgress.ProgressBar1.Step = 100
         ProgressNo = 0
-        frmSource.Visible = True
-        frmSource.ProgressBar1.Value = 1
-        frmSource.ProgressBar1.Value = 0
+        frmProgress.Visible = True
+        frmProgress.ProgressBar1.Value = 1
+        frmProgress.ProgressBar1.Value = 0
 
         rstNOD.MoveFirst()
         Do While Not rstNOD.EOF
@@ -159,15 +159,15 @@ Partial Module General
 
             hourprecis = rstNOD.Fields("ACTUAL_DATE").Value
 
-            i = Year(rstNOD.Fields("ACTUAL_DATE").Value)
-            j = Month(rstNOD.Fields("ACTUAL_DATE").Value)
-            k = hourprecis.Day
-            Counts = Hour(rstNOD.Fields("ACTUAL_DATE").Value)
+            intYear = Year(rstNOD.Fields("ACTUAL_DATE").Value)
+            intMonth = Month(rstNOD.Fields("ACTUAL_DATE").Value)
+            intDay = hourprecis.Day
+            intHour = Hour(rstNOD.Fields("ACTUAL_DATE").Value)
 
             ' Matching is by year, month, day and hour of ACTUAL_DATE, so minutes are ignored. If
             ' several climate rows share the hour, the first one returned is used.
-            strSQL = "SELECT * FROM [Climate] WHERE YEAR([DateTime]) = " & i & " AND MONTH([DateTime]) = " & _
-                    j & " AND DAY([DateTime]) = " & k & " AND HOUR([DateTime]) = " & Counts
+            strSQL = "SELECT * FROM [Climate] WHERE YEAR([DateTime]) = " & intYear & " AND MONTH([DateTime]) = " & _
+                    intMonth & " AND DAY([DateTime]) = " & intDay & " AND HOUR([DateTime]) = " & intHour
             rstSearch.Open(strSQL, datConnection2, ADODB.CursorTypeEnum.adOpenUnspecified, ADODB.LockTypeEnum.adLockUnspecified)
 
             If rstSearch.EOF Then
@@ -498,7 +498,7 @@ Partial Module General
                 End If
 
                 ' Hours 0–6 and 18–23 count as night.
-                If Counts <= 6 Or Counts >= 18 Then
+                If intHour <= 6 Or intHour >= 18 Then
                     Night = 1
                     rstNEW.Fields("Night").Value = True
                 End If
@@ -507,10 +507,10 @@ Partial Module General
                 ' fields. The Close at End_Inc_normal then closes this second recordset.
                 rstSearch.Close()
 
-                Counts = Counts - 0
+                intHour = intHour - 0
 
-                strSQL = "SELECT * FROM [Climate] WHERE YEAR([DateTime]) = " & i & " AND MONTH([DateTime]) = " & _
-                    j & " AND DAY([DateTime]) = " & k & " AND HOUR([DateTime]) = " & Counts
+                strSQL = "SELECT * FROM [Climate] WHERE YEAR([DateTime]) = " & intYear & " AND MONTH([DateTime]) = " & _
+                    intMonth & " AND DAY([DateTime]) = " & intDay & " AND HOUR([DateTime]) = " & intHour
 
                 rstSearch.Open(strSQL, datConnection2,
                         ADODB.CursorTypeEnum.adOpenUnspecified, ADODB.LockTypeEnum.adLockUnspecified)
@@ -786,12 +786,12 @@ End_IncProb_Loop:
             ProgressNo = ProgressNo + 1
             ' The counter reaches the Maximum set from the record count exactly at the last
             ' record.
-            frmSource.ProgressBar1.Value = ProgressNo
+            frmProgress.ProgressBar1.Value = ProgressNo
 
         Loop
 
-        frmSource.ProgressBar1.Value = 0
-        frmSource.Visible = False
+        frmProgress.ProgressBar1.Value = 0
+        frmProgress.Visible = False
 
         rstNEW.Close()
 
