@@ -7,8 +7,8 @@ Partial Module General
         Dim strDX As String
         Dim strFileName(3) As String, tblNames(5) As String
         Dim tmpBoolean As Boolean
-        Dim gdblogin1 As ADODB.Connection
-        Dim gogRead2 As ADODB.Connection
+        Dim dbMain As ADODB.Connection
+        Dim dbProject As ADODB.Connection
         Dim success As Double
         Dim debvalue As Double
         Dim fltProgVal As Single
@@ -37,13 +37,13 @@ Partial Module General
 
         Dim maxrows As Integer, imyrow As Integer
 
-        gdblogin1 = New ADODB.Connection
-        gdblogin1.Provider = "Microsoft.Jet.OLEDB.4.0"
-        gdblogin1.Open(GlobalVariables.gdbmainname)
+        dbMain = New ADODB.Connection
+        dbMain.Provider = "Microsoft.Jet.OLEDB.4.0"
+        dbMain.Open(GlobalVariables.gdbmainname)
 
-        gogRead2 = New ADODB.Connection
-        gogRead2.Provider = "Microsoft.Jet.OLEDB.4.0"
-        gogRead2.Open(GlobalVariables.gdbproject)
+        dbProject = New ADODB.Connection
+        dbProject.Provider = "Microsoft.Jet.OLEDB.4.0"
+        dbProject.Open(GlobalVariables.gdbproject)
 
         Dim rsIncident As ADODB.Recordset = CreateObject("ADODB.Recordset")
         Dim rec As ADODB.Recordset = CreateObject("ADODB.Recordset")
@@ -62,12 +62,12 @@ Partial Module General
         'For "All RWYs" option
         If GlobalVariables.gbolAllRSATotProb = True Then
 
-            rsProb.Open("SELECT * FROM [RWY_Characteristics] WHERE [Project ID] = " & GlobalVariables.gnumprojectID, gdblogin1)
+            rsProb.Open("SELECT * FROM [RWY_Characteristics] WHERE [Project ID] = " & GlobalVariables.gnumprojectID, dbMain)
 
         Else
 
             ' Only RWY_ID is quoted. The project ID is concatenated as a number.
-            rsProb.Open("SELECT * FROM [RWY_Characteristics] WHERE [Project ID] = " & GlobalVariables.gnumprojectID & " AND [RWY_ID] = " & QuoteSqlText(GlobalVariables.gstrRSACalcTotProb), gdblogin1)
+            rsProb.Open("SELECT * FROM [RWY_Characteristics] WHERE [Project ID] = " & GlobalVariables.gnumprojectID & " AND [RWY_ID] = " & QuoteSqlText(GlobalVariables.gstrRSACalcTotProb), dbMain)
 
         End If
 
@@ -150,7 +150,7 @@ Partial Module General
 
                 ' The results table is opened once per runway and closed after that runway's
                 ' veer-offs. Rows are only added and never updated.
-                rsResults.Open("[RSA_Probabilities]", gogRead2, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockOptimistic, -1)
+                rsResults.Open("[RSA_Probabilities]", dbProject, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockOptimistic, -1)
 
                 elevation = 0
                 temperature = 15
@@ -176,7 +176,7 @@ Partial Module General
 
                     ' The incident names come from tblNames, so quoting them with Chr(34) is
                     ' enough here.
-                    rsIncident.Open("SELECT * FROM [Location_Probability_Model_Parameters] WHERE [Incident] = " & Chr(34) & tblNames(i) & Chr(34), gdblogin1)
+                    rsIncident.Open("SELECT * FROM [Location_Probability_Model_Parameters] WHERE [Incident] = " & Chr(34) & tblNames(i) & Chr(34), dbMain)
                     rsIncident.MoveFirst()
 
                     'Variables for overshoots (relative to runways)... Question 11 of questionaire
@@ -393,7 +393,7 @@ Partial Module General
                                     strDX = "A"
                                     strProb1_RSALoc = strRSA_OR
 
-                                    rec.Open("SELECT [NOD_Probabilities].NOD_ID, [NOD_Probabilities].P_LDOR, [NOD_Probabilities].P_LDUS, [NOD_Probabilities].P_TOOR FROM [NOD_Probabilities] INNER JOIN [NOD_Final] ON [NOD_Probabilities].NOD_ID = [NOD_Final].NOD_ID WHERE [NOD_Final].BOUND = " & Chr(34) & strDX & Chr(34) & " AND [NOD_Final].RUNWAY_ID = " & QuoteSqlText(strProb1_RSALoc), gogRead2)
+                                    rec.Open("SELECT [NOD_Probabilities].NOD_ID, [NOD_Probabilities].P_LDOR, [NOD_Probabilities].P_LDUS, [NOD_Probabilities].P_TOOR FROM [NOD_Probabilities] INNER JOIN [NOD_Final] ON [NOD_Probabilities].NOD_ID = [NOD_Final].NOD_ID WHERE [NOD_Final].BOUND = " & Chr(34) & strDX & Chr(34) & " AND [NOD_Final].RUNWAY_ID = " & QuoteSqlText(strProb1_RSALoc), dbProject)
 
                                     If rec.EOF = False Then
 
@@ -424,7 +424,7 @@ Partial Module General
                                     strDX = "D"
                                     strProb1_RSALoc = strRSA_OR
 
-                                    rec.Open("SELECT [NOD_Probabilities].NOD_ID, [NOD_Probabilities].P_LDOR, [NOD_Probabilities].P_LDUS, [NOD_Probabilities].P_TOOR FROM [NOD_Probabilities] INNER JOIN [NOD_Final] ON [NOD_Probabilities].NOD_ID = [NOD_Final].NOD_ID WHERE [NOD_Final].BOUND = " & Chr(34) & strDX & Chr(34) & " AND [NOD_Final].RUNWAY_ID = " & QuoteSqlText(strProb1_RSALoc), gogRead2)
+                                    rec.Open("SELECT [NOD_Probabilities].NOD_ID, [NOD_Probabilities].P_LDOR, [NOD_Probabilities].P_LDUS, [NOD_Probabilities].P_TOOR FROM [NOD_Probabilities] INNER JOIN [NOD_Final] ON [NOD_Probabilities].NOD_ID = [NOD_Final].NOD_ID WHERE [NOD_Final].BOUND = " & Chr(34) & strDX & Chr(34) & " AND [NOD_Final].RUNWAY_ID = " & QuoteSqlText(strProb1_RSALoc), dbProject)
 
                                     If rec.EOF = False Then
 
@@ -453,7 +453,7 @@ Partial Module General
                                     strDX = "A"
                                     strProb1_RSALoc = strRSA_US
 
-                                    rec.Open("SELECT [NOD_Probabilities].NOD_ID, [NOD_Probabilities].P_LDOR, [NOD_Probabilities].P_LDUS, [NOD_Probabilities].P_TOOR FROM [NOD_Probabilities] INNER JOIN [NOD_Final] ON [NOD_Probabilities].NOD_ID = [NOD_Final].NOD_ID WHERE [NOD_Final].BOUND = " & Chr(34) & strDX & Chr(34) & " AND [NOD_Final].RUNWAY_ID = " & QuoteSqlText(strProb1_RSALoc), gogRead2)
+                                    rec.Open("SELECT [NOD_Probabilities].NOD_ID, [NOD_Probabilities].P_LDOR, [NOD_Probabilities].P_LDUS, [NOD_Probabilities].P_TOOR FROM [NOD_Probabilities] INNER JOIN [NOD_Final] ON [NOD_Probabilities].NOD_ID = [NOD_Final].NOD_ID WHERE [NOD_Final].BOUND = " & Chr(34) & strDX & Chr(34) & " AND [NOD_Final].RUNWAY_ID = " & QuoteSqlText(strProb1_RSALoc), dbProject)
 
                                     If rec.EOF = False Then
                                         rec.MoveFirst()
@@ -654,7 +654,7 @@ Partial Module General
                                     strDX = "A"
                                     strProb1_RSALoc = strRSA_OR
 
-                                    rec.Open("SELECT [NOD_Probabilities].NOD_ID, [NOD_Probabilities].P_LDOR, [NOD_Probabilities].P_LDUS, [NOD_Probabilities].P_TOOR, [NOD_Final].AIRCRAFT_TYPE FROM [NOD_Probabilities] INNER JOIN [NOD_Final] ON [NOD_Probabilities].NOD_ID = [NOD_Final].NOD_ID WHERE [NOD_Final].BOUND = " & Chr(34) & strDX & Chr(34) & " AND [NOD_Final].RUNWAY_ID = " & QuoteSqlText(strProb1_RSALoc), gogRead2)
+                                    rec.Open("SELECT [NOD_Probabilities].NOD_ID, [NOD_Probabilities].P_LDOR, [NOD_Probabilities].P_LDUS, [NOD_Probabilities].P_TOOR, [NOD_Final].AIRCRAFT_TYPE FROM [NOD_Probabilities] INNER JOIN [NOD_Final] ON [NOD_Probabilities].NOD_ID = [NOD_Final].NOD_ID WHERE [NOD_Final].BOUND = " & Chr(34) & strDX & Chr(34) & " AND [NOD_Final].RUNWAY_ID = " & QuoteSqlText(strProb1_RSALoc), dbProject)
 
                                     If rec.EOF = False Then
 
@@ -665,13 +665,13 @@ Partial Module General
                                             If i <> 3 Then
 
                                                 'Search ICAO first
-                                                rs1.Open("SELECT [MTOW] FROM [Aircraft] WHERE [ICAO_Code] = " & QuoteSqlText(rec.Fields("AIRCRAFT_TYPE").Value), gdblogin1)
+                                                rs1.Open("SELECT [MTOW] FROM [Aircraft] WHERE [ICAO_Code] = " & QuoteSqlText(rec.Fields("AIRCRAFT_TYPE").Value), dbMain)
 
                                                 'If ICAO is not found, then search IATA
                                                 If rs1.EOF = True Then
 
                                                     rs1.Close()
-                                                    rs1.Open("SELECT [MTOW] FROM [Aircraft] WHERE [IATA_Code] = " & QuoteSqlText(rec.Fields("AIRCRAFT_TYPE").Value), gdblogin1)
+                                                    rs1.Open("SELECT [MTOW] FROM [Aircraft] WHERE [IATA_Code] = " & QuoteSqlText(rec.Fields("AIRCRAFT_TYPE").Value), dbMain)
 
                                                     If rs1.EOF = True Then
                                                         rs1.Close()
@@ -752,7 +752,7 @@ A1:
                                     strDX = "D"
                                     strProb1_RSALoc = strRSA_OR
 
-                                    rec.Open("SELECT [NOD_Probabilities].NOD_ID, [NOD_Probabilities].P_LDOR, [NOD_Probabilities].P_LDUS, [NOD_Probabilities].P_TOOR, [NOD_Final].AIRCRAFT_TYPE FROM [NOD_Probabilities] INNER JOIN [NOD_Final] ON [NOD_Probabilities].NOD_ID = [NOD_Final].NOD_ID WHERE [NOD_Final].BOUND = " & Chr(34) & strDX & Chr(34) & " AND [NOD_Final].RUNWAY_ID = " & QuoteSqlText(strProb1_RSALoc), gogRead2)
+                                    rec.Open("SELECT [NOD_Probabilities].NOD_ID, [NOD_Probabilities].P_LDOR, [NOD_Probabilities].P_LDUS, [NOD_Probabilities].P_TOOR, [NOD_Final].AIRCRAFT_TYPE FROM [NOD_Probabilities] INNER JOIN [NOD_Final] ON [NOD_Probabilities].NOD_ID = [NOD_Final].NOD_ID WHERE [NOD_Final].BOUND = " & Chr(34) & strDX & Chr(34) & " AND [NOD_Final].RUNWAY_ID = " & QuoteSqlText(strProb1_RSALoc), dbProject)
 
 
                                     If rec.EOF = False Then
@@ -764,13 +764,13 @@ A1:
                                             If i <> 3 Then
 
                                                 'Search ICAO first
-                                                rs1.Open("SELECT [MTOW] FROM [Aircraft] WHERE [ICAO_Code] = " & QuoteSqlText(rec.Fields("AIRCRAFT_TYPE").Value), gdblogin1)
+                                                rs1.Open("SELECT [MTOW] FROM [Aircraft] WHERE [ICAO_Code] = " & QuoteSqlText(rec.Fields("AIRCRAFT_TYPE").Value), dbMain)
 
                                                 'If ICAO is not found, then search IATA
                                                 If rs1.EOF = True Then
 
                                                     rs1.Close()
-                                                    rs1.Open("SELECT [MTOW] FROM [Aircraft] WHERE [IATA_Code] = " & QuoteSqlText(rec.Fields("AIRCRAFT_TYPE").Value), gdblogin1)
+                                                    rs1.Open("SELECT [MTOW] FROM [Aircraft] WHERE [IATA_Code] = " & QuoteSqlText(rec.Fields("AIRCRAFT_TYPE").Value), dbMain)
 
                                                     If rs1.EOF = True Then
                                                         rs1.Close()
@@ -836,7 +836,7 @@ A3:
                                     strDX = "A"
                                     strProb1_RSALoc = strRSA_US
 
-                                    rec.Open("SELECT [NOD_Probabilities].NOD_ID, [NOD_Probabilities].P_LDOR, [NOD_Probabilities].P_LDUS, [NOD_Probabilities].P_TOOR, [NOD_Final].AIRCRAFT_TYPE FROM [NOD_Probabilities] INNER JOIN [NOD_Final] ON [NOD_Probabilities].NOD_ID = [NOD_Final].NOD_ID WHERE [NOD_Final].BOUND = " & Chr(34) & strDX & Chr(34) & " AND [NOD_Final].RUNWAY_ID = " & QuoteSqlText(strProb1_RSALoc), gogRead2)
+                                    rec.Open("SELECT [NOD_Probabilities].NOD_ID, [NOD_Probabilities].P_LDOR, [NOD_Probabilities].P_LDUS, [NOD_Probabilities].P_TOOR, [NOD_Final].AIRCRAFT_TYPE FROM [NOD_Probabilities] INNER JOIN [NOD_Final] ON [NOD_Probabilities].NOD_ID = [NOD_Final].NOD_ID WHERE [NOD_Final].BOUND = " & Chr(34) & strDX & Chr(34) & " AND [NOD_Final].RUNWAY_ID = " & QuoteSqlText(strProb1_RSALoc), dbProject)
 
                                     If rec.EOF = False Then
 
@@ -847,13 +847,13 @@ A3:
                                             If i <> 3 Then
 
                                                 'Search ICAO first
-                                                rs1.Open("SELECT [MTOW] FROM [Aircraft] WHERE [ICAO_Code] = " & QuoteSqlText(rec.Fields("AIRCRAFT_TYPE").Value), gdblogin1)
+                                                rs1.Open("SELECT [MTOW] FROM [Aircraft] WHERE [ICAO_Code] = " & QuoteSqlText(rec.Fields("AIRCRAFT_TYPE").Value), dbMain)
 
                                                 'If ICAO is not found, then search IATA
                                                 If rs1.EOF = True Then
 
                                                     rs1.Close()
-                                                    rs1.Open("SELECT [MTOW] FROM [Aircraft] WHERE [IATA_Code] = " & QuoteSqlText(rec.Fields("AIRCRAFT_TYPE").Value), gdblogin1)
+                                                    rs1.Open("SELECT [MTOW] FROM [Aircraft] WHERE [IATA_Code] = " & QuoteSqlText(rec.Fields("AIRCRAFT_TYPE").Value), dbMain)
 
                                                     If rs1.EOF = True Then
                                                         rs1.Close()
@@ -930,7 +930,7 @@ A5:
 
                 For i = 4 To 5
 
-                    rsIncident.Open("SELECT * FROM [Location_Probability_Model_Parameters] WHERE [Incident] = " & Chr(34) & tblNames(i) & Chr(34), gdblogin1)
+                    rsIncident.Open("SELECT * FROM [Location_Probability_Model_Parameters] WHERE [Incident] = " & Chr(34) & tblNames(i) & Chr(34), dbMain)
                     rsIncident.MoveFirst()
 
                     'Variables for overshoots (relative to runways)... Question 11 of questionaire
@@ -974,7 +974,7 @@ A5:
                             strDX = "A"
                             strProb1_RSALoc = GlobalVariables.gstrRSACalcTotProb
 
-                            rec.Open("SELECT [NOD_Probabilities].NOD_ID, [NOD_Probabilities].P_LDVO, [NOD_Probabilities].Wingspan FROM [NOD_Probabilities] INNER JOIN [NOD_Final] ON [NOD_Probabilities].NOD_ID = [NOD_Final].NOD_ID WHERE [NOD_Final].BOUND = " & Chr(34) & strDX & Chr(34) & " AND [NOD_Final].RUNWAY_ID = " & QuoteSqlText(strProb1_RSALoc), gogRead2)
+                            rec.Open("SELECT [NOD_Probabilities].NOD_ID, [NOD_Probabilities].P_LDVO, [NOD_Probabilities].Wingspan FROM [NOD_Probabilities] INNER JOIN [NOD_Final] ON [NOD_Probabilities].NOD_ID = [NOD_Final].NOD_ID WHERE [NOD_Final].BOUND = " & Chr(34) & strDX & Chr(34) & " AND [NOD_Final].RUNWAY_ID = " & QuoteSqlText(strProb1_RSALoc), dbProject)
 
                             If rec.EOF = False Then
 
@@ -1020,7 +1020,7 @@ A5:
                             strDX = "D"
                             strProb1_RSALoc = GlobalVariables.gstrRSACalcTotProb
 
-                            rec.Open("SELECT [NOD_Probabilities].NOD_ID, [NOD_Probabilities].wingspan, [NOD_Probabilities].P_TOVO FROM [NOD_Probabilities] INNER JOIN [NOD_Final] ON [NOD_Probabilities].NOD_ID = [NOD_Final].NOD_ID WHERE [NOD_Final].BOUND = " & Chr(34) & strDX & Chr(34) & " AND [NOD_Final].RUNWAY_ID = " & QuoteSqlText(strProb1_RSALoc), gogRead2)
+                            rec.Open("SELECT [NOD_Probabilities].NOD_ID, [NOD_Probabilities].wingspan, [NOD_Probabilities].P_TOVO FROM [NOD_Probabilities] INNER JOIN [NOD_Final] ON [NOD_Probabilities].NOD_ID = [NOD_Final].NOD_ID WHERE [NOD_Final].BOUND = " & Chr(34) & strDX & Chr(34) & " AND [NOD_Final].RUNWAY_ID = " & QuoteSqlText(strProb1_RSALoc), dbProject)
 
                             If rec.EOF = False Then
 
@@ -1081,11 +1081,11 @@ A4:
 
                 ' Every runway matched by this query gets CTRL_TotProb set, whether or not it
                 ' produced any results rows.
-                rs.Open("SELECT * FROM [RWY_Characteristics] WHERE [Project ID] = " & GlobalVariables.gnumprojectID, gdblogin1, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+                rs.Open("SELECT * FROM [RWY_Characteristics] WHERE [Project ID] = " & GlobalVariables.gnumprojectID, dbMain, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
 
             Else
 
-                rs.Open("SELECT * FROM [RWY_Characteristics] WHERE [Project ID] = " & GlobalVariables.gnumprojectID & " AND [RWY_ID] = " & QuoteSqlText(GlobalVariables.gstrRSACalcTotProb), gdblogin1, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+                rs.Open("SELECT * FROM [RWY_Characteristics] WHERE [Project ID] = " & GlobalVariables.gnumprojectID & " AND [RWY_ID] = " & QuoteSqlText(GlobalVariables.gstrRSACalcTotProb), dbMain, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
 
             End If
 
@@ -1108,8 +1108,8 @@ End1:
 
         ' Both connections are closed and Excel quits on the normal exit and after a missing
         ' drawing.
-        gogRead2.Close()
-        gdblogin1.Close()
+        dbProject.Close()
+        dbMain.Close()
         'close Excel
         XL1.Quit()
 

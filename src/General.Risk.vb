@@ -16,9 +16,9 @@ Partial Module General
         Dim dblProbRSA(3) As Double
         Dim dbldrel(120) As Double
         Dim strchar1(140, 120, 4) As String
-        Dim dbProj As New ADODB.Connection
-        dbProj.Provider = "Microsoft.Jet.OLEDB.4.0"
-        dbProj.Open(gdbmainname)
+        Dim dbMain As New ADODB.Connection
+        dbMain.Provider = "Microsoft.Jet.OLEDB.4.0"
+        dbMain.Open(gdbmainname)
         Dim dbproject As New ADODB.Connection
         dbproject.Provider = "Microsoft.Jet.OLEDB.4.0"
         dbproject.Open(gdbproject)
@@ -48,7 +48,7 @@ Partial Module General
         Dim intAircraftgroup As Integer
         Dim intLateDev, intrun, j, pq As Integer
         Dim strchar10, strchar11 As String
-        Dim pp As ProgressBar
+        Dim frmProgress As ProgressBar
         Dim intcounter As Integer
         Dim intstart_rw, intend_rw As Integer 'defining the rows and cols of intersec runway
         Dim intstart_ld As Integer 'defining the rows and cols of lateral deviation
@@ -67,14 +67,14 @@ Partial Module General
         Else
             strSQL = "SELECT * FROM [RWY_Characteristics] WHERE [Project ID] = " & gnumprojectID & " AND [RWY_ID] = """ & Replace(gstrRSACalcTotProb, """", """""") & """"
         End If
-        recRWYCharact.Open(strSQL, dbProj)
+        recRWYCharact.Open(strSQL, dbMain)
         If Not recRWYCharact.EOF Then recRWYCharact.MoveFirst()
         If recRWYCharact.EOF Then
             MessageBox.Show("Selected RSA has not been defined.", "Data required", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             recRWYCharact.Close()
             GoTo CloseConnections
         End If
-        pp = New ProgressBar
+        frmProgress = New ProgressBar
         Do Until recRWYCharact.EOF
             ' The global is overwritten per row. RWYtoRSA and the output rows use it, and after
             ' the loop it holds the last RWY_ID.
@@ -84,7 +84,7 @@ Partial Module General
             If IsDBNull(recRWYCharact.Fields("RSA_file_overrun").Value) OrElse recRWYCharact.Fields("RSA_file_overrun").Value = Nothing Then
                 MessageBox.Show("Geometric drawing of RSA " & gstrRSACalcTotProb & " for overruns was not found. Please verify if a drawing excel file has been created for it.", "Data required", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 recRWYCharact.Close()
-                pp.Visible = False
+                frmProgress.Visible = False
                 GoTo CloseConnections
             End If
             ' Passes 1 and 2 read the same overrun drawing and pass 3 reads the undershoot
@@ -94,7 +94,7 @@ Partial Module General
             If IsDBNull(recRWYCharact.Fields("RSA_file_undershoot").Value) OrElse recRWYCharact.Fields("RSA_file_undershoot").Value = Nothing Then
                 MessageBox.Show("Geometric drawing of RSA " & gstrRSACalcTotProb & " for undershoots was not found. Please verify if a drawing excel file has been created for it.", "Data required", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 recRWYCharact.Close()
-                pp.Visible = False
+                frmProgress.Visible = False
                 GoTo CloseConnections
             End If
             arrProbFileLocation(3) = Application.StartupPath & "\My RSA Projects\" & gstrprojectfolder & "\RSA Drawings\" & recRWYCharact.Fields("RSA_file_undershoot").Value
@@ -129,15 +129,15 @@ Partial Module General
             intAngRes = 63 'reference angle for calculation of the angular expansion
             intINTAngRes = 10
             intcounter = 0
-            pp.ProgressBar1.Maximum = 3
-            pp.ProgressBar1.Step = 1
-            pp.Visible = True
-            pp.Text = "Running RSA " & recRWYCharact.Fields("RWY_ID").Value & "..."
+            frmProgress.ProgressBar1.Maximum = 3
+            frmProgress.ProgressBar1.Step = 1
+            frmProgress.Visible = True
+            frmProgress.Text = "Running RSA " & recRWYCharact.Fields("RWY_ID").Value & "..."
             For intArmCalcstep As Integer = 1 To 3
                 ' A row must exist for each incident name, and only the first matching row is
                 ' read.
                 strSQL = "SELECT * FROM [Location_Probability_Model_Parameters] WHERE [Incident] = """ & arrProbFileName(intArmCalcstep) & """"
-                recRSAProb.Open(strSQL, dbProj)
+                recRSAProb.Open(strSQL, dbMain)
                 recRSAProb.MoveFirst()
                 dblcoefa = recRSAProb.Fields("x_a_Raw").Value
                 dblcoefb = recRSAProb.Fields("x_b_Raw").Value
@@ -218,13 +218,13 @@ Partial Module General
                             ' This is always True in passes 1 and 2; only pass 3 skips the lookup.
                             If intArmCalcstep <> 3 Then
                                 strSQL = "SELECT [MTOW],[Wingspan] FROM [Aircraft] WHERE [ICAO_Code] = """ & Replace(recNODProb.Fields("AIRCRAFT_TYPE").Value & "", """", """""") & """"
-                                recAircraft.Open(strSQL, dbProj)
+                                recAircraft.Open(strSQL, dbMain)
                                 ' The ICAO code is tried first and the IATA code only when nothing
                                 ' matches.
                                 If recAircraft.EOF Then
                                     recAircraft.Close()
                                     strSQL = "SELECT [MTOW],[Wingspan] FROM [Aircraft] WHERE [IATA_Code] = """ & Replace(recNODProb.Fields("AIRCRAFT_TYPE").Value & "", """", """""") & """"
-                                    recAircraft.Open(strSQL, dbProj)
+                                    recAircraft.Open(strSQL, dbMain)
                                     If recAircraft.EOF Then
                                         ' An aircraft type found under neither ICAO nor IATA code
                                         ' gets no row; the pass goes on with the next movement.
@@ -355,11 +355,11 @@ CloseNODProb1:
                         Do Until recNODProb.EOF
                             If intArmCalcstep <> 3 Then
                                 strSQL = "SELECT [MTOW],[Wingspan] FROM [Aircraft] WHERE [ICAO_Code] = """ & Replace(recNODProb.Fields("AIRCRAFT_TYPE").Value & "", """", """""") & """"
-                                recAircraft.Open(strSQL, dbProj)
+                                recAircraft.Open(strSQL, dbMain)
                                 If recAircraft.EOF Then
                                     recAircraft.Close()
                                     strSQL = "SELECT [MTOW],[Wingspan] FROM [Aircraft] WHERE [IATA_Code] = """ & Replace(recNODProb.Fields("AIRCRAFT_TYPE").Value & "", """", """""") & """"
-                                    recAircraft.Open(strSQL, dbProj)
+                                    recAircraft.Open(strSQL, dbMain)
                                     If recAircraft.EOF Then
                                         recAircraft.Close()
                                         GoTo NextNODProb2
@@ -455,11 +455,11 @@ CloseNODProb2:
                             ' because only column 1 is used.
                             If intArmCalcstep = 3 Then
                                 strSQL = "SELECT [MTOW],[Wingspan] FROM [Aircraft] WHERE [ICAO_Code] = """ & Replace(recNODProb.Fields("AIRCRAFT_TYPE").Value & "", """", """""") & """"
-                                recAircraft.Open(strSQL, dbProj)
+                                recAircraft.Open(strSQL, dbMain)
                                 If recAircraft.EOF Then
                                     recAircraft.Close()
                                     strSQL = "SELECT [MTOW],[Wingspan] FROM [Aircraft] WHERE [IATA_Code] = """ & Replace(recNODProb.Fields("AIRCRAFT_TYPE").Value & "", """", """""") & """"
-                                    recAircraft.Open(strSQL, dbProj)
+                                    recAircraft.Open(strSQL, dbMain)
                                     If recAircraft.EOF Then
                                         recAircraft.Close()
                                         GoTo NextNODProb3
@@ -544,10 +544,10 @@ CloseNODProb3:
                 End Select
                 dblProbRSA(intArmCalcstep) = 0
                 intcounter = intcounter + 1
-                pp.ProgressBar1.Value = intcounter
+                frmProgress.ProgressBar1.Value = intcounter
             Next intArmCalcstep
-            pp.ProgressBar1.Value = 0
-            pp.Visible = False
+            frmProgress.ProgressBar1.Value = 0
+            frmProgress.Visible = False
             recRSAprobRisk.Close()
             recRWYCharact.MoveNext()
         Loop
@@ -561,7 +561,7 @@ CloseNODProb3:
             strSQL = "SELECT * FROM [RWY_Characteristics] WHERE [Project ID] = " & gnumprojectID & " AND [RWY_ID] = """ & Replace(gstrRSACalcTotProb, """", """""") & """"
         End If
         ' A dynamic, optimistic cursor lets each Update write the flag back.
-        recRWYCharactNODs.Open(strSQL, dbProj, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+        recRWYCharactNODs.Open(strSQL, dbMain, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
         recRWYCharactNODs.MoveFirst()
         Do Until recRWYCharactNODs.EOF
             recRWYCharactNODs.Fields("CTRL_TotProbRisk").Value = True
@@ -573,7 +573,7 @@ CloseNODProb3:
 ' Early exits jump here as well, so no runway gets flagged on those paths.
 CloseConnections:
         dbproject.Close()
-        dbProj.Close()
+        dbMain.Close()
         xlapp.Quit()
 
     End Sub

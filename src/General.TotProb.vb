@@ -156,7 +156,7 @@ Partial Module General
             temp = RWYtoRSA(gstrRSACalcTotProb, "US")
 
             'Define the XL Model parameters
-            tempADOR3.Open("[RSA_Probabilities]", dbproject, 0, 3)
+            tempADOR3.Open("[RSA_Probabilities]", dbproject, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockOptimistic)
 
             dbl_d_0 = 0
             dblNorm = 15 'Norm of the wind (m/s)
@@ -655,7 +655,7 @@ isNothingCMB3:
         End If
 
         ' Opened with a dynamic cursor and optimistic locking so the flag can be updated in place.
-        acm.Open(strSQL, dbmain, 2, 3)
+        acm.Open(strSQL, dbmain, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
         acm.MoveFirst()
 
         Do Until acm.EOF
