@@ -81,7 +81,7 @@ Partial Module General
             gstrRSACalcTotProb = recRWYCharact.Fields("RWY_ID").Value
             ' A missing drawing stops the whole run. Rows already appended for earlier runways
             ' stay, and no runway is flagged.
-            If IsDBNull(recRWYCharact.Fields("RSA_file_overrun").Value) OrElse recRWYCharact.Fields("RSA_file_overrun").Value = Nothing Then
+            If recRWYCharact.Fields("RSA_file_overrun").Value & "" = "" Then
                 MessageBox.Show("Geometric drawing of RSA " & gstrRSACalcTotProb & " for overruns was not found. Please verify if a drawing excel file has been created for it.", "Data required", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 recRWYCharact.Close()
                 frmProgress.Visible = False
@@ -91,7 +91,7 @@ Partial Module General
             ' drawing. The array index equals intArmCalcstep, and slot 0 is unused.
             arrProbFileLocation(1) = Application.StartupPath & "\My RSA Projects\" & gstrprojectfolder & "\RSA Drawings\" & recRWYCharact.Fields("RSA_file_overrun").Value
             arrProbFileLocation(2) = Application.StartupPath & "\My RSA Projects\" & gstrprojectfolder & "\RSA Drawings\" & recRWYCharact.Fields("RSA_file_overrun").Value
-            If IsDBNull(recRWYCharact.Fields("RSA_file_undershoot").Value) OrElse recRWYCharact.Fields("RSA_file_undershoot").Value = Nothing Then
+            If recRWYCharact.Fields("RSA_file_undershoot").Value & "" = "" Then
                 MessageBox.Show("Geometric drawing of RSA " & gstrRSACalcTotProb & " for undershoots was not found. Please verify if a drawing excel file has been created for it.", "Data required", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 recRWYCharact.Close()
                 frmProgress.Visible = False

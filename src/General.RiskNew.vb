@@ -128,7 +128,7 @@ Partial Module General
             gstrRSACalcTotProb = rstRecordsetLocParams.Fields("RWY_ID").Value
 
             'Open RSA data
-            If IsDBNull(rstRecordsetLocParams.Fields("RSA_file_overrun").Value) OrElse rstRecordsetLocParams.Fields("RSA_file_overrun").Value = Nothing Then
+            If rstRecordsetLocParams.Fields("RSA_file_overrun").Value & "" = "" Then
                 ' This ends the whole run. Rows already written for earlier runways remain in
                 ' RSA_Probabilities_Risk.
                 MessageBox.Show("Geometric drawing of RSA " & gstrRSACalcTotProb & " for overruns was not found. Please verify if a drawing excel file has been created for it.", "Data required", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
@@ -140,7 +140,7 @@ Partial Module General
             ' Incident.
             excelfilename(1) = Application.StartupPath & "\My RSA Projects\" & gstrprojectfolder & "\RSA Drawings\" & rstRecordsetLocParams.Fields("RSA_file_overrun").Value
             excelfilename(2) = Application.StartupPath & "\My RSA Projects\" & gstrprojectfolder & "\RSA Drawings\" & rstRecordsetLocParams.Fields("RSA_file_overrun").Value
-            If IsDBNull(rstRecordsetLocParams.Fields("RSA_file_undershoot").Value) OrElse rstRecordsetLocParams.Fields("RSA_file_undershoot").Value = Nothing Then
+            If rstRecordsetLocParams.Fields("RSA_file_undershoot").Value & "" = "" Then
                 MessageBox.Show("Geometric drawing of RSA " & gstrRSACalcTotProb & " for undershoots was not found. Please verify if a drawing excel file has been created for it.", "Data required", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 rstRecordsetLocParams.Close()
                 pb1.Visible = False

@@ -186,7 +186,7 @@ Partial Module General
 
             ' Leaving here keeps every probability row already appended for earlier runways, but
             ' it skips the CTRL_TotProbRisk update for all of them.
-            If IsDBNull(WyRSAProb_Recordset.Fields("RSA_file_veeroff").Value) OrElse WyRSAProb_Recordset.Fields("RSA_file_veeroff").Value = Nothing Then
+            If WyRSAProb_Recordset.Fields("RSA_file_veeroff").Value & "" = "" Then
                 MessageBox.Show("Geometric drawing of RSA " & gstrRSACalcTotProb & " for veer-offs was not found. Please verify if a drawing excel file has been created for it.", "Data required", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 WyRSAProb_Recordset.Close()
                 Prog.Visible = False

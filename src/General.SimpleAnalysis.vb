@@ -127,7 +127,7 @@ Partial Module General
                 gstrRSACalcTotProb = rs2.Fields("RWY_ID").Value
                 ' A null or empty drawing name stops the whole run. Excel quits, the database
                 ' connections are closed, and the template is not filled.
-                If IsDBNull(rs2.Fields("RSA_file_veeroff").Value) OrElse rs2.Fields("RSA_file_veeroff").Value = Nothing Then
+                If rs2.Fields("RSA_file_veeroff").Value & "" = "" Then
                     MessageBox.Show("Geometric drawing of RSA " & gstrRSACalcTotProb & " for veer-offs was not found. Please verify if a drawing excel file has been created for it.", "Data required", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                     rs2.Close()
                     frmProgBar.Visible = False

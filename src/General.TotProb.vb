@@ -120,7 +120,7 @@ Partial Module General
             ' every stored row. After the loop it holds the last runway.
             gstrRSACalcTotProb = tempADOR2.Fields("RWY_ID").Value
 
-            If IsDBNull(tempADOR2.Fields("RSA_file_overrun").Value) OrElse tempADOR2.Fields("RSA_file_overrun").Value = Nothing Then
+            If tempADOR2.Fields("RSA_file_overrun").Value & "" = "" Then
 
                 ' A missing drawing stops the whole run. Rows already written for earlier runways
                 ' stay, and no runway is marked as done.
@@ -135,7 +135,7 @@ Partial Module General
                 RSAdrawings(2) = Application.StartupPath & "\My RSA Projects\" & gstrprojectfolder & "\RSA Drawings\" & tempADOR2.Fields("RSA_file_overrun").Value
             End If
 
-            If IsDBNull(tempADOR2.Fields("RSA_file_undershoot").Value) OrElse tempADOR2.Fields("RSA_file_undershoot").Value = Nothing Then
+            If tempADOR2.Fields("RSA_file_undershoot").Value & "" = "" Then
 
                 MessageBox.Show("Geometric drawing of RSA " & gstrRSACalcTotProb & " for undershoots was not found. Please verify if a drawing excel file has been created for it.", "Data required", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 tempADOR2.Close()

@@ -96,7 +96,7 @@ Partial Module General
                 ' below, and the file names, follow this runway rather than the user's selection.
                 GlobalVariables.gstrRSACalcTotProb = rsProb.Fields("RWY_ID").Value
 
-                If IsDBNull(rsProb.Fields("RSA_file_overrun").Value) OrElse rsProb.Fields("RSA_file_overrun").Value = Nothing Then
+                If rsProb.Fields("RSA_file_overrun").Value & "" = "" Then
 
                     MessageBox.Show("Geometric drawing of RSA " & GlobalVariables.gstrRSACalcTotProb & " for overruns was not found. Please verify if a drawing excel file has been created for it.", "Data required", MessageBoxButtons.OK, MessageBoxIcon.Warning)
 
@@ -117,7 +117,7 @@ Partial Module General
 
                 End If
 
-                If IsDBNull(rsProb.Fields("RSA_file_undershoot").Value) OrElse rsProb.Fields("RSA_file_undershoot").Value = Nothing Then
+                If rsProb.Fields("RSA_file_undershoot").Value & "" = "" Then
 
                     MessageBox.Show("Geometric drawing of RSA " & GlobalVariables.gstrRSACalcTotProb & " for undershoots was not found. Please verify if a drawing excel file has been created for it.", "Data required", MessageBoxButtons.OK, MessageBoxIcon.Warning)
 
